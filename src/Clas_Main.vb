@@ -398,8 +398,8 @@ Public Class Clas_Main
             End If
 
         Else
-            'Se a tabela de configurações não existir, cria novamente o schema com tablePrefix e cria as tabelas para possibilitar a execução das atualizações
-            Validate_Version_Executable()
+            'Se a versão não estiver gravada, grava a versão atual
+            Clas_MySQL.Set_Config("sistema.versaoExecutavel", "String", Application.ProductVersion, "0", "Versão do Executável", 0, "", "")
             Result = True
         End If
 

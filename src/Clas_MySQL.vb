@@ -1,4 +1,3 @@
-Imports System.Data.OleDb
 Public Class Clas_MySQL
 
     ''' <summary>
@@ -53,7 +52,7 @@ Public Class Clas_MySQL
             With Adodb_Connection_Update
                 .Mode = ADODB.ConnectModeEnum.adModeReadWrite
                 .CursorLocation = ADODB.CursorLocationEnum.adUseServer
-                .ConnectionString = Connect_Driver & _
+                .ConnectionString = Connect_Driver & ";" & _
                                 "Server=" & Host_Name & ";" & _
                                 "Port=" & Port_Number & ";" & _
                                 "Database=" & Schema_Name & ";" & _
@@ -307,7 +306,6 @@ Public Class Clas_MySQL
     Public Shared Sub FillDataGrid(ByVal Query_Value As String, ByRef DataGridView_Owner As DataGridView)
         Dim Adodb_Recordset As New ADODB.Recordset()
         Try
-            Dim Data_Adapter As New OleDbDataAdapter()
             Dim Data_Set As New DataSet("Pesquisa")
             If Clas_MySQL.Query_Consult(Query_Value, Adodb_Recordset) Then
                 With Adodb_Recordset
@@ -315,9 +313,9 @@ Public Class Clas_MySQL
                         ' Columns are cleared first so columns left from an earlier query do not
                         ' stay beside the new ones.
                         DataGridView_Owner.Columns.Clear()
-                        ' This overload copies the rows of the open ADO recordset into the DataSet
-                        ' table "Tabela", which the grid then binds to.
-                        Data_Adapter.Fill(Data_Set, Adodb_Recordset, "Tabela")
+                        ' Copies the rows of the open ADO recordset into the DataSet table
+                        ' "Tabela", which the grid then binds to.
+                        Fill_Data_Set(Data_Set, Adodb_Recordset, "Tabela")
                         DataGridView_Owner.DataSource = Data_Set
                         DataGridView_Owner.DataMember = "Tabela"
                     End If
@@ -330,11 +328,48 @@ Public Class Clas_MySQL
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Copies the rows of an open recordset, from its current row to EOF, into a new table of the
+    ''' DataSet, with the fields' names and a column type for each field's ADO type.
+    ''' </summary>
+    Private Shared Sub Fill_Data_Set(ByRef Data_Set As DataSet, ByRef Adodb_Recordset As ADODB.Recordset, ByVal Table_Name As String)
+        Dim Data_Table As DataTable = Data_Set.Tables.Add(Table_Name)
+        With Adodb_Recordset
+            For Index As Integer = 0 To .Fields.Count - 1
+                Select Case .Fields(Index).Type
+                    Case ADODB.DataTypeEnum.adTinyInt, ADODB.DataTypeEnum.adSmallInt, ADODB.DataTypeEnum.adInteger
+                        Data_Table.Columns.Add(.Fields(Index).Name, GetType(Integer))
+                    Case ADODB.DataTypeEnum.adBigInt
+                        Data_Table.Columns.Add(.Fields(Index).Name, GetType(Long))
+                    Case ADODB.DataTypeEnum.adNumeric
+                        Data_Table.Columns.Add(.Fields(Index).Name, GetType(Decimal))
+                    Case ADODB.DataTypeEnum.adSingle, ADODB.DataTypeEnum.adDouble
+                        Data_Table.Columns.Add(.Fields(Index).Name, GetType(Double))
+                    Case ADODB.DataTypeEnum.adBoolean
+                        Data_Table.Columns.Add(.Fields(Index).Name, GetType(Boolean))
+                    Case ADODB.DataTypeEnum.adDBDate, ADODB.DataTypeEnum.adDBTimeStamp
+                        Data_Table.Columns.Add(.Fields(Index).Name, GetType(Date))
+                    Case ADODB.DataTypeEnum.adChar, ADODB.DataTypeEnum.adVarChar, ADODB.DataTypeEnum.adLongVarChar
+                        Data_Table.Columns.Add(.Fields(Index).Name, GetType(String))
+                    Case Else
+                        Data_Table.Columns.Add(.Fields(Index).Name, GetType(Object))
+                End Select
+            Next
+            Do While Not .EOF
+                Dim Values(.Fields.Count - 1) As Object
+                For Index As Integer = 0 To .Fields.Count - 1
+                    Values(Index) = .Fields(Index).Value
+                Next
+                Data_Table.Rows.Add(Values)
+                .MoveNext()
+            Loop
+        End With
+    End Sub
+
     Public Shared Function FillDataGridView_Result_Message(ByVal Query_Value As String, ByRef DataGridView_Owner As DataGridView) As String
         Dim Adodb_Recordset As New ADODB.Recordset()
         Dim Result_Message As String = String.Empty
         Try
-            Dim Data_Adapter As New OleDbDataAdapter
             Dim Data_Set As New DataSet("Pesquisa")
             Result_Message = Query_Consult_Result_Message(Query_Value, Adodb_Recordset)
             If Result_Message.Trim.Length = 0 Then
@@ -344,7 +379,7 @@ Public Class Clas_MySQL
                         ' 3 gives "3 Registros encontrados", 0 gives "0 Registro encontrado".
                         Result_Message = .Source & vbNewLine & "--> " & .RecordCount & " Registro" & IIf(.RecordCount > 1, "s", "") & " encontrado" & IIf(.RecordCount > 1, "s", "")
                         DataGridView_Owner.Columns.Clear()
-                        Data_Adapter.Fill(Data_Set, Adodb_Recordset, "Tabela")
+                        Fill_Data_Set(Data_Set, Adodb_Recordset, "Tabela")
                         DataGridView_Owner.DataSource = Data_Set
                         DataGridView_Owner.DataMember = "Tabela"
                     End If

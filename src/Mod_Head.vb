@@ -167,13 +167,13 @@ Public Module Mod_Head
         ' DateSerial rolls month 13 into January of the next year, and day 0 of the following
         ' month is the last day of this one. For example, (2, 2024) gives 29.
         Dim pDateRef As Date = DateSerial(Year, Month + 1, 1)
-        Return Day(DateSerial(DateAndTime.Year(pDateRef), DateAndTime.Month(pDateRef), Day(pDateRef) - 1))
+        Return DateAndTime.Day(DateSerial(DateAndTime.Year(pDateRef), DateAndTime.Month(pDateRef), DateAndTime.Day(pDateRef) - 1))
     End Function
 
     Public Function Get_First_Day_Month(ByVal Month As Integer, ByVal Year As Integer) As Integer
         Dim pDateRef As Date = DateSerial(Year, Month, 1)
         ' Always 1 for a valid month and year.
-        Return Day(DateSerial(DateAndTime.Year(pDateRef), DateAndTime.Month(pDateRef), Day(pDateRef)))
+        Return DateAndTime.Day(DateSerial(DateAndTime.Year(pDateRef), DateAndTime.Month(pDateRef), DateAndTime.Day(pDateRef)))
     End Function
 
     Public Sub Get_Period_Between_Dates(ByRef Date_Start As Date, ByRef Date_Finish As Date)

@@ -1,13 +1,13 @@
 -- FalconSup database: the schemas, tables and accounts the program reads and writes.
--- falcon_dados is the main schema (registry value MySqlSchemaName): it holds `configuracoes`
--- and the Falcon tables; `integracao.bd.*` names the other schemas.
+-- falcon_cia is the main schema (registry value MySqlSchemaName) of the company with sigla
+-- 'cia': it holds `configuracoes` and the Falcon tables; `integracao.bd.*` names the other schemas.
 
-CREATE DATABASE IF NOT EXISTS `falcon_dados` DEFAULT CHARACTER SET utf8mb4;
+CREATE DATABASE IF NOT EXISTS `falcon_cia` DEFAULT CHARACTER SET utf8mb4;
 CREATE DATABASE IF NOT EXISTS `falcon_audit` DEFAULT CHARACTER SET utf8mb4;
 CREATE DATABASE IF NOT EXISTS `dda_nss` DEFAULT CHARACTER SET utf8mb4;
 CREATE DATABASE IF NOT EXISTS `nss` DEFAULT CHARACTER SET utf8mb4;
 
-USE `falcon_dados`;
+USE `falcon_cia`;
 
 CREATE TABLE IF NOT EXISTS `configuracoes` (
   `nome` varchar(100) NOT NULL COMMENT 'Nome do parâmetro',
@@ -20,7 +20,7 @@ CREATE TABLE IF NOT EXISTS `configuracoes` (
 ) COMMENT='Configurações';
 
 INSERT IGNORE INTO `configuracoes` (`nome`, `tipo`, `valor`, `valor_padrao`, `descricao`) VALUES
-  ('integracao.bd.falcon', 'String', 'falcon_dados', '', 'Banco de dados do Falcon'),
+  ('integracao.bd.falcon', 'String', 'falcon_cia', '', 'Banco de dados do Falcon'),
   ('integracao.bd.dda_nss', 'String', 'dda_nss', '', 'Banco de dados da DDA'),
   ('integracao.bd.auditoria', 'String', 'falcon_audit', '', 'Banco de dados da auditoria'),
   ('integracao.bd.dominio', 'String', 'nss', '', 'Banco de dados do domínio'),
@@ -130,6 +130,9 @@ CREATE TABLE IF NOT EXISTS `empresa` (
   `logotipo_vertical` longblob DEFAULT NULL,
   PRIMARY KEY (`id_empresa`)
 ) COMMENT='Empresa';
+
+INSERT IGNORE INTO `empresa` (`id_empresa`, `sigla`, `razao_social`, `nome_abreviado`) VALUES
+  (1, 'cia', 'Companhia', 'Companhia');
 
 CREATE TABLE IF NOT EXISTS `cnf_sem_imagem` (
   `id` bigint(20) NOT NULL AUTO_INCREMENT,

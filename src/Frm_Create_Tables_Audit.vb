@@ -1388,9 +1388,10 @@ Public Class Frm_Create_Tables_Audit
     ''' Returns the nullability and default clause. The type is cut before "(", so "decimal(10,2)"
     ''' becomes "decimal" and "int(11) unsigned" becomes "int". Names without parentheses such as
     ''' "datetime" stay whole and go to Case Else. Example: a non-nullable varchar(45) with an empty
-    ''' default gives " NOT NULL DEFAULT ''", and a nullable int(11) with default "NULL" gives "
-    ''' NULL DEFAULT NULL". Defaults are inserted as given, without quotes. Spatial, blob and text
-    ''' types get no DEFAULT clause.
+    ''' default gives " NOT NULL DEFAULT ''", a non-nullable one with no default ("NULL") gives
+    ''' " NOT NULL", and a nullable int(11) with default "NULL" gives " NULL DEFAULT NULL".
+    ''' Defaults are inserted as given, without quotes. Spatial, blob and text types get no
+    ''' DEFAULT clause.
     ''' </summary>
     Private Function Get_Line_Command_Default_Value(Column_Type As String,
                                                     Is_Nullable As Boolean,
@@ -1426,7 +1427,7 @@ Public Class Frm_Create_Tables_Audit
                  "varbinary",
                  "enum",
                  "set"
-                Lcl_Command_Data_Type = IIf(Is_Nullable = False, " NOT NULL DEFAULT ", " NULL DEFAULT ") & IIf(Column_Default.Trim.Length = 0, "''", Column_Default)
+                Lcl_Command_Data_Type = IIf(Is_Nullable = False, " NOT NULL", " NULL") & IIf(Is_Nullable = False And Column_Default = "NULL", "", " DEFAULT " & IIf(Column_Default.Trim.Length = 0, "''", Column_Default))
 
             Case "geometry",
                  "point",
@@ -1449,7 +1450,7 @@ Public Class Frm_Create_Tables_Audit
                 Lcl_Command_Data_Type = IIf(Is_Nullable = False, " NOT NULL", " NULL")
 
             Case Else
-                Lcl_Command_Data_Type = IIf(Is_Nullable = False, " NOT NULL DEFAULT ", " NULL DEFAULT ") & IIf(Column_Default.Trim.Length = 0, "''", Column_Default)
+                Lcl_Command_Data_Type = IIf(Is_Nullable = False, " NOT NULL", " NULL") & IIf(Is_Nullable = False And Column_Default = "NULL", "", " DEFAULT " & IIf(Column_Default.Trim.Length = 0, "''", Column_Default))
         End Select
 
         Return Lcl_Command_Data_Type

@@ -31,6 +31,7 @@ Public Module Mod_Main
         Usuario.Name = MySql_User_Name
         Usuario.Identify = Get_User_Identify()
         Empresa.Id_Empresa = GetValorCampoTabela("`id_empresa`", "`empresa`", "", 0)
+        Empresa.Sigla = GetValorCampoTabela("`sigla`", "`empresa`", "`id_empresa` = " & Empresa.Id_Empresa, "")
         Empresa.Razao_Social = GetValorCampoTabela("`razao_social`", "`empresa`", "`id_empresa` = " & Empresa.Id_Empresa, "")
         System_Name = My.Application.Info.ProductName
         Initialize_Schema_Name_Integration("configuracoes")

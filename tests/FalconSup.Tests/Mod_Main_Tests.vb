@@ -5,7 +5,7 @@ Public Class Mod_Main_Tests
         Connect_Test()
         Disconnect()
         Assert.True(Mod_Main.Connect_Database())
-        Assert.Equal("falcon_dados", Integracao.BD_Falcon)
+        Assert.Equal("falcon_cia", Integracao.BD_Falcon)
         Assert.Equal("dda_nss", Integracao.BD_Dda_Nss)
         Assert.Equal("falcon_audit", Integracao.BD_Audit_Nss)
         Assert.Equal("root", Usuario.Login)

@@ -1,0 +1,97 @@
+Public Class Frm_Create_Tables_Audit_Tests
+
+    Public Sub New()
+        Connect_Test()
+        Run_Sql("DROP DATABASE IF EXISTS `fxa_cia`", "DROP DATABASE IF EXISTS `fxa_audit`", "CREATE DATABASE `fxa_cia`",
+                "CREATE TABLE `fxa_cia`.`poste` (`id` int NOT NULL AUTO_INCREMENT PRIMARY KEY, `codigo` varchar(10) NOT NULL, `descricao` varchar(50) NOT NULL COMMENT 'Descrição', `ativo` tinyint(1) NOT NULL DEFAULT 1, UNIQUE KEY `uk_codigo` (`codigo`))",
+                "CREATE TABLE `fxa_cia`.`medidor` (`id` int NOT NULL AUTO_INCREMENT PRIMARY KEY, `numero` varchar(10) NOT NULL, `ctrl_upd` tinyint(1) NOT NULL DEFAULT 0)")
+    End Sub
+
+    ''' <summary>Shows the screen, selects the schema and lists its tables (all checked), then checks only the given ones.</summary>
+    Private Function Open_Screen(Schema_Name As String, ParamArray Tables As String()) As Frm_Create_Tables_Audit
+        Dim Screen As New Frm_Create_Tables_Audit
+        Screen.Show()
+        Screen.Cbx_Schema_Names.SelectedItem = Schema_Name
+        Screen.Tsp_Tools_Bars_Tsb_Tables.PerformClick()
+        For I = 0 To Screen.Clb_Tables_Name.Items.Count - 1
+            Screen.Clb_Tables_Name.SetItemChecked(I, Tables.Contains(Screen.Clb_Tables_Name.Items(I)))
+        Next
+        Return Screen
+    End Function
+
+    Private Function Audit_Rows(Sql As String) As String()
+        Dim Rst As New ADODB.Recordset
+        Dim Rows As New List(Of String)
+        Assert.True(Query_Consult(Sql, Rst))
+        Do While Not Rst.EOF
+            Rows.Add(String.Join("|", Enumerable.Range(0, Rst.Fields.Count).Select(Function(I) CStr(If(IsDBNull(Rst.Fields(I).Value), "", Rst.Fields(I).Value)))))
+            Rst.MoveNext()
+        Loop
+        Return Rows.ToArray
+    End Function
+
+    <Fact>
+    Public Sub Create_And_Nullable_Audit_Insert_Deactivate_And_Delete()
+        Dim Screen = Open_Screen("fxa_cia", "poste")
+        Assert.Equal({"medidor", "poste"}, Screen.Clb_Tables_Name.Items.Cast(Of String).ToArray)
+        Screen.Tsp_Tools_Bars_Tsb_Create.PerformClick()
+        Screen.Tsp_Tools_Bars_Tsb_Nullale.PerformClick()
+        Assert.Equal("", Screen.Txt_Erros.Text)
+        Screen.Close()
+
+        Run_Sql("INSERT INTO `fxa_cia`.`poste` (`codigo`, `descricao`) VALUES ('P1', 'Poste 1')",
+                "UPDATE `fxa_cia`.`poste` SET `ativo` = 0 WHERE `codigo` = 'P1'",
+                "DELETE FROM `fxa_cia`.`poste` WHERE `codigo` = 'P1'")
+        ' The update row keeps the old value of each changed column and NULL for the others.
+        Assert.Equal({"Incluído|P1|1", "Desativado||1", "Excluído|P1|0"}, Audit_Rows("SELECT `ds_auditoria`, `codigo`, `ativo` FROM `fxa_audit`.`poste` ORDER BY `id_auditoria`"))
+    End Sub
+
+    <Fact>
+    Public Sub Ctrl_Upd_Guard_Skips_Flagged_Updates_And_Filters_Follow_Audit_Copies()
+        Dim Screen = Open_Screen("fxa_cia", "medidor")
+        Screen.Tsp_Tools_Bars_Tsb_Create.PerformClick()
+        Screen.Tsp_Tools_Bars_Tsb_Nullale.PerformClick()
+        Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM information_schema.COLUMNS WHERE TABLE_SCHEMA = 'fxa_audit' AND COLUMN_NAME = 'ctrl_upd'"))
+
+        Run_Sql("INSERT INTO `fxa_cia`.`medidor` (`numero`, `ctrl_upd`) VALUES ('M1', 1)",
+                "UPDATE `fxa_cia`.`medidor` SET `numero` = 'M2' WHERE `numero` = 'M1'",
+                "UPDATE `fxa_cia`.`medidor` SET `ctrl_upd` = 0",
+                "UPDATE `fxa_cia`.`medidor` SET `numero` = 'M3'")
+        Assert.Equal({"Alterado|M2"}, Audit_Rows("SELECT `ds_auditoria`, `numero` FROM `fxa_audit`.`medidor`"))
+
+        Screen.Chk_Selection_Exists_Tables.Checked = True
+        Screen.Tsp_Tools_Bars_Tsb_Tables.PerformClick()
+        Assert.Equal({"medidor"}, Screen.Clb_Tables_Name.Items.Cast(Of String).ToArray)
+        Screen.Chk_Selection_Not_Exists_Tables.Checked = True
+        Screen.Tsp_Tools_Bars_Tsb_Tables.PerformClick()
+        Assert.Equal({"poste"}, Screen.Clb_Tables_Name.Items.Cast(Of String).ToArray)
+
+        Screen.Chk_Selection_Exists_Tables.Checked = True
+        Screen.Tsp_Tools_Bars_Tsb_Tables.PerformClick()
+        Screen.Tsp_Tools_Bars_Tsb_Clear_Audit.PerformClick()
+        Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM information_schema.TRIGGERS WHERE TRIGGER_SCHEMA = 'fxa_cia'"))
+        Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM information_schema.TABLES WHERE TABLE_SCHEMA = 'fxa_audit'"))
+        Screen.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Adjust_Adds_Not_Null_Column_Without_Default_And_Recreates_Triggers()
+        ' Adjust reads the source columns from the connected schema.
+        Run_Sql("DROP TABLE IF EXISTS `falcon_cia`.`fxa_rede`", "DROP TABLE IF EXISTS `falcon_audit`.`fxa_rede`",
+                "CREATE TABLE `falcon_cia`.`fxa_rede` (`id` int NOT NULL AUTO_INCREMENT PRIMARY KEY, `nome` varchar(20) NOT NULL)")
+        Try
+            Dim Screen = Open_Screen("falcon_cia", "fxa_rede")
+            Screen.Tsp_Tools_Bars_Tsb_Create.PerformClick()
+            Run_Sql("ALTER TABLE `falcon_cia`.`fxa_rede` ADD COLUMN `fase` varchar(3) NOT NULL COMMENT 'Fase' AFTER `nome`")
+            Screen.Tsp_Tools_Bars_Tsb_Alter_Table_Audit.PerformClick()
+            Assert.Equal("", Screen.Txt_Erros.Text)
+            Screen.Close()
+
+            Run_Sql("INSERT INTO `falcon_cia`.`fxa_rede` (`nome`, `fase`) VALUES ('R1', 'ABC')")
+            Assert.Equal({"Incluído|R1|ABC"}, Audit_Rows("SELECT `ds_auditoria`, `nome`, `fase` FROM `falcon_audit`.`fxa_rede`"))
+        Finally
+            Run_Sql("DROP TABLE IF EXISTS `falcon_cia`.`fxa_rede`", "DROP TABLE IF EXISTS `falcon_audit`.`fxa_rede`")
+        End Try
+    End Sub
+
+End Class

@@ -488,9 +488,9 @@ Public Class Frm_Create_Views
                             ' special mode, any name already in the select list is removed from
                             ' this table's list before it is split again.
                             If Columns_Name_View.Contains(V) Then Columns_Name_All = Columns_Name_All.Replace(V, "")
-                            ' Removing the first name leaves a leading comma, which is dropped
-                            ' here so that Split does not yield an empty column name.
-                            If Columns_Name_All.Substring(0, 1) = "," Then Columns_Name_All = Columns_Name_All.Substring(1)
+                            ' Removing a name leaves a doubled, leading or trailing comma, which
+                            ' is dropped here so that Split does not yield an empty column name.
+                            Columns_Name_All = Columns_Name_All.Replace(",,", ",").Trim(","c)
                         Next
                     End If
                     '----- Carrega os campos 

@@ -79,7 +79,7 @@ Public Class Frm_Cadastro_Cnf_DDA
     End Sub
 
     Private Sub Sts_Barra_Situacao_DoubleClick(sender As Object, e As EventArgs) Handles Sts_Barra_Situacao.DoubleClick
-        Dim obj_Form As New Frm_Visualiza_Auditoria(Clas_Main.Integracao.BD_Falcon, Istr_Table_Name, 0)
+        Dim obj_Form As New Frm_Visualiza_Auditoria(Clas_Main.Integracao.BD_Audit_Nss, Istr_Table_Name, 0)
         obj_Form.ShowDialog(Me)
     End Sub
 

@@ -52,16 +52,16 @@ Public Class Frm_Pesquisa_Simples
         If P0_Search_Window_Title IsNot Nothing Then
             MyBase.Text = Me.P0_Search_Window_Title
         End If
+        ' Carrega Filtros adicionais de pesquisa
+        If P13_Filters_ComboBox IsNot Nothing Then
+            Call Load_Filters()
+        End If
         ' Já passa o nome da tabela para proceder a pesquisa
         If P12_Completed_Query = True Then
             Call Search(Me.Txt_Criterios.Text)
         End If
         ' Ajusta da Datagrid
         Call Adjust_Columns()
-        ' Carrega Filtros adicionais de pesquisa
-        If P13_Filters_ComboBox IsNot Nothing Then
-            Call Load_Filters()
-        End If
         ' Verifica se a Consulta é Através da Zona/Livro/Conta
         If Me.Gbx_Criterio_Zlc.Visible = True Then
             Me.Txt_Zona.Focus()

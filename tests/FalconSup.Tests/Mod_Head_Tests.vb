@@ -22,7 +22,7 @@ Public Class Mod_Head_Tests
     Public Sub Invalid_Document_Keeps_Digits_And_Releases_Focus_Lock()
         Dim Lock_LostFocus As Boolean = True
         Dim Result As String = Nothing
-        Dim Messages = Close_Message_Boxes(Sub() Result = Mod_Head.Get_Format_Valid_Cpf_Cnpj("111.444.777-36", True, Lock_LostFocus))
+        Dim Messages = Close_Dialogs(Sub() Result = Mod_Head.Get_Format_Valid_Cpf_Cnpj("111.444.777-36", True, Lock_LostFocus))
         Assert.Equal("11144477736", Result)
         Assert.False(Lock_LostFocus)
         Assert.Single(Messages)

@@ -19,7 +19,7 @@ Public Class Mod_Main_Tests
         Try
             Run_Sql("UPDATE `configuracoes` SET `valor` = '9.0.0.0' WHERE `nome` = 'sistema.versaoExecutavel'")
             Dim Result As Boolean = True
-            Assert.Single(Close_Message_Boxes(Sub() Result = Validate_Version_Executable()))
+            Assert.Single(Close_Dialogs(Sub() Result = Validate_Version_Executable()))
             Assert.False(Result)
 
             Run_Sql("UPDATE `configuracoes` SET `valor` = '0.9.0.0' WHERE `nome` = 'sistema.versaoExecutavel'")

@@ -1,5 +1,5 @@
 ' Helpers of the tests: the connection the program's own start makes, SQL run on it, and
-' message boxes closed as they open (a MessageBox is modal and would block the run).
+' modal dialogs closed as they open (a MessageBox is modal and would block the run).
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 Module Test_Database
@@ -27,17 +27,22 @@ Module Test_Database
         Return Value
     End Function
 
-    ''' <summary>Runs the action; every message box it opens is closed at once, and their texts are returned.</summary>
-    Public Function Close_Message_Boxes(Action As Action) As List(Of String)
+    ''' <summary>
+    ''' Runs the action; every modal dialog it opens (message boxes included) is closed at once. Returns
+    ''' each one's message text, or what Describe reads from it.
+    ''' </summary>
+    Public Function Close_Dialogs(Action As Action, Optional Describe As Func(Of Form, String) = Nothing) As List(Of String)
         Dim Texts As New List(Of String)
         Dim Closer As New Timer With {.Interval = 100}
         AddHandler Closer.Tick, Sub()
-                                    For Each Open_Form As Form In Application.OpenForms.Cast(Of Form).ToList
-                                        If Open_Form.GetType.Name.Contains("MessageBox") Then
-                                            Dim Text_Field = Open_Form.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                                            Texts.Add(If(Text_Field IsNot Nothing, CStr(Text_Field.GetValue(Open_Form)), Open_Form.Text))
-                                            Open_Form.Close()
-                                        End If
+                                    For Each Open_Form As Form In Application.OpenForms.Cast(Of Form).Where(Function(F) F.Modal).ToList
+                                        Dim Text_Field = Open_Form.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                        Try
+                                            Texts.Add(If(Text_Field IsNot Nothing, CStr(Text_Field.GetValue(Open_Form)), If(Describe IsNot Nothing, Describe(Open_Form), Open_Form.Text)))
+                                        Catch ex As Exception
+                                            Texts.Add(ex.Message)
+                                        End Try
+                                        Open_Form.Close()
                                     Next
                                 End Sub
         Closer.Start()
@@ -49,5 +54,22 @@ Module Test_Database
         End Try
         Return Texts
     End Function
+
+End Module
+
+Module Test_Screens
+
+    ''' <summary>Selects the grid row whose column holds the value, as a user's click does.</summary>
+    Public Sub Select_Row(Grid As DataGridView, Column As String, Value As Object)
+        Grid.ClearSelection()
+        Dim Row = Grid.Rows.Cast(Of DataGridViewRow).First(Function(R) Not R.IsNewRow AndAlso CStr(R.Cells(Column).Value) = CStr(Value))
+        Grid.CurrentCell = Row.Cells(0)
+        Row.Selected = True
+    End Sub
+
+    ''' <summary>Raises a control's protected event as the user's mouse or keyboard would.</summary>
+    Public Sub Raise(Target As Control, Method_Name As String, Args As EventArgs)
+        GetType(Control).GetMethod(Method_Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Target, {Args})
+    End Sub
 
 End Module

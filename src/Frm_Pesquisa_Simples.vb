@@ -350,7 +350,7 @@ Public Class Frm_Pesquisa_Simples
             If Me.P3_Optional_Criterion.Trim.Length > 0 Then
                 V_Query += Me.P3_Optional_Criterion & " AND "
             End If
-            V_Query += Get_Filter_ComboBox()
+            V_Query += Get_Filter_ComboBox() & " "
         Else
             If V_Query.Contains(" WHERE ") = False Then
                 V_Query += " WHERE "

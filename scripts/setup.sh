@@ -10,7 +10,7 @@ PASSWORD=${FALCON_DB_PASSWORD:-}
 SCHEMA=${FALCON_DB_SCHEMA:-falcon_cia}
 DATA=${FALCON_DB_DATA:-/tmp/falcon_sup_mariadb}
 here=$(cd "$(dirname "$0")/.." && pwd)
-client() { "$@" --protocol=tcp -h"$HOST" -P"$PORT" -u"$USER_NAME" ${PASSWORD:+-p"$PASSWORD"}; }
+client() { "$@" --default-character-set=utf8mb4 --protocol=tcp -h"$HOST" -P"$PORT" -u"$USER_NAME" ${PASSWORD:+-p"$PASSWORD"}; }
 if ! client mariadb-admin ping >/dev/null 2>&1; then
   if [ ! -d "$DATA/mysql" ]; then
     mkdir -p "$DATA"

@@ -25,11 +25,11 @@ Public Class Frm_Cadastro_Cnf_DDA_Tests
         Dim Screen As New Frm_Cadastro_Cnf_DDA()
         Screen.Show(Owner)
         Assert.True(Owner.Enabled)
-        Select_Row(Screen.Dwg_Table_Name, "Tabela", "empresa")
+        Select_Row(Screen.Dwg_Table_Name, "Tabela", "configuracoes")
         Select_Row(Screen.Dwg_Table_Name_DDA, "Tabela", "fxd_leitura")
         Screen.Dtp_Vigencia.Value = New Date(2026, 3, 1)
         Screen.Tsp_Barra_Opcoes_Tsb_Salvar.PerformClick()
-        Assert.Equal("empresa|Empresa|Leituras|2026-03-01|1|root", Link("CONCAT_WS('|', `table_name`, `table_comment`, `table_comment_dda`, `vigencia`, `ativo`, `ds_usuario`)"))
+        Assert.Equal("configuracoes|Configurações|Leituras|2026-03-01|1|root", Link("CONCAT_WS('|', `table_name`, `table_comment`, `table_comment_dda`, `vigencia`, `ativo`, `ds_usuario`)"))
         Assert.NotNull(Link("`data_hora_usuario`"))
 
         Dim Id = Link("`id`")

@@ -530,6 +530,7 @@ Next_Loop:
         Integracao.BD_Dda_Nss = CType(Clas_MySQL.Get_Config("integracao.bd.dda_nss", Nothing, "", Tabela_Config), String)
         Integracao.BD_Cep_Nss = CType(Clas_MySQL.Get_Config("integracao.bd.cep_nss", Nothing, "", Tabela_Config), String)
         Integracao.BD_Cbo_Nss = CType(Clas_MySQL.Get_Config("integracao.bd.cbo_nss", Nothing, "", Tabela_Config), String)
+        Integracao.BD_Dominio = CType(Clas_MySQL.Get_Config("integracao.bd.dominio", Nothing, "", Tabela_Config), String)
 
         Integracao.BD_Veiculos = CType(Clas_MySQL.Get_Config("integracao.bd.veiculos", Nothing, "", Tabela_Config), String)
         Integracao.BD_Cnae_Nss = CType(Clas_MySQL.Get_Config("integracao.bd.cnae_nss", Nothing, "", Tabela_Config), String)
@@ -804,7 +805,7 @@ Next_Loop:
                 Next
             End If
 
-            str_SQL = "SELECT TABLE_NAME, COLUMN_NAME FROM " & Clas_MySQL.MySql_Schema_Name & ".KEY_COLUMN_USAGE " & _
+            str_SQL = "SELECT TABLE_NAME, COLUMN_NAME FROM " & Clas_MySQL.MySql_Information_Schema & ".KEY_COLUMN_USAGE " & _
                         "WHERE TABLE_SCHEMA = '" & Set_String_MySql(If(pstr_Base_Dados, "")) & "' " & _
                             "AND REFERENCED_TABLE_NAME = '" & Set_String_MySql(pstr_Tabela.Replace("`", "")) & "'"
             If strConsideracao.Trim <> "" Then

@@ -1,8 +1,5 @@
 ' Stand-in for ADO (ADODB): a connection. An ODBC-style string whose driver name contains "MySQL"
 ' is served by MySqlConnector; any other Driver={...} string goes unchanged to System.Data.Odbc.
-Imports System.Data.Odbc
-Imports MySqlConnector
-
 Public Class Connection
     Private Db_Connection As DbConnection
     Private Is_Open As Boolean = False

@@ -2,7 +2,6 @@
 ' settings, the MySQL ODBC driver entry that Get_MySql_Driver looks for, and this machine's .NET
 ' runtime under the keys the .NET installer writes.
 ' Usage: Setup_Registry <host> <port> <user> <password> <schema>
-Imports Microsoft.Win32
 
 Module Setup_Registry
 

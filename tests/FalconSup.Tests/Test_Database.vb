@@ -28,10 +28,10 @@ Module Test_Database
     End Function
 
     ''' <summary>
-    ''' Runs the action; every modal dialog it opens (message boxes included) is closed at once. Returns
-    ''' each one's message text, or what Describe reads from it.
+    ''' Runs the action; every modal dialog it opens (message boxes included) is closed at once, or
+    ''' answered with the button whose text is Answer ("Yes", "No" in Mono's boxes). Returns each one's message text, or what Describe reads from it.
     ''' </summary>
-    Public Function Close_Dialogs(Action As Action, Optional Describe As Func(Of Form, String) = Nothing) As List(Of String)
+    Public Function Close_Dialogs(Action As Action, Optional Describe As Func(Of Form, String) = Nothing, Optional Answer As String = Nothing) As List(Of String)
         Dim Texts As New List(Of String)
         Dim Closer As New Timer With {.Interval = 100}
         AddHandler Closer.Tick, Sub()
@@ -42,7 +42,8 @@ Module Test_Database
                                         Catch ex As Exception
                                             Texts.Add(ex.Message)
                                         End Try
-                                        Open_Form.Close()
+                                        Dim Answer_Button = Open_Form.Controls.OfType(Of Button).FirstOrDefault(Function(B) B.Text = Answer)
+                                        If Answer_Button IsNot Nothing Then Answer_Button.PerformClick() Else Open_Form.Close()
                                     Next
                                 End Sub
         Closer.Start()

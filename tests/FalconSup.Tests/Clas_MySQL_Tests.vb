@@ -1,10 +1,16 @@
 Public Class Clas_MySQL_Tests
+    Implements IDisposable
 
     Public Sub New()
         Connect_Test()
-        Run_Sql("DROP DATABASE IF EXISTS `falcon_sup_test`", "CREATE DATABASE `falcon_sup_test`",
+        Dispose()
+        Run_Sql("CREATE DATABASE `falcon_sup_test`",
                 "CREATE TABLE `falcon_sup_test`.`item` (`id` int NOT NULL PRIMARY KEY, `descricao` varchar(50), `valor` decimal(10,2), `ativo` tinyint(1))",
                 "INSERT INTO `falcon_sup_test`.`item` VALUES (1, 'Poste', 10.5, 1), (2, 'Cabo', NULL, 0), (3, 'Ação', 3, 1)")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Run_Sql("DROP DATABASE IF EXISTS `falcon_sup_test`")
     End Sub
 
     <Fact>

@@ -1,10 +1,16 @@
 Public Class Frm_Create_Tables_Audit_Tests
+    Implements IDisposable
 
     Public Sub New()
         Connect_Test()
-        Run_Sql("DROP DATABASE IF EXISTS `fxa_cia`", "DROP DATABASE IF EXISTS `fxa_audit`", "CREATE DATABASE `fxa_cia`",
+        Dispose()
+        Run_Sql("CREATE DATABASE `fxa_cia`",
                 "CREATE TABLE `fxa_cia`.`poste` (`id` int NOT NULL AUTO_INCREMENT PRIMARY KEY, `codigo` varchar(10) NOT NULL, `descricao` varchar(50) NOT NULL COMMENT 'Descrição', `ativo` tinyint(1) NOT NULL DEFAULT 1, UNIQUE KEY `uk_codigo` (`codigo`))",
                 "CREATE TABLE `fxa_cia`.`medidor` (`id` int NOT NULL AUTO_INCREMENT PRIMARY KEY, `numero` varchar(10) NOT NULL, `ctrl_upd` tinyint(1) NOT NULL DEFAULT 0)")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Run_Sql("DROP DATABASE IF EXISTS `fxa_cia`", "DROP DATABASE IF EXISTS `fxa_audit`")
     End Sub
 
     ''' <summary>Shows the screen, selects the schema and lists its tables (all checked), then checks only the given ones.</summary>
@@ -58,6 +64,12 @@ Public Class Frm_Create_Tables_Audit_Tests
                 "UPDATE `fxa_cia`.`medidor` SET `ctrl_upd` = 0",
                 "UPDATE `fxa_cia`.`medidor` SET `numero` = 'M3'")
         Assert.Equal({"Alterado|M2"}, Audit_Rows("SELECT `ds_auditoria`, `numero` FROM `fxa_audit`.`medidor`"))
+
+        Run_Sql("DROP TRIGGER `fxa_cia`.`taua_medidor`")
+        Screen.Tsp_Tools_Bars_Tsb_Recreate_Trigger.PerformClick()
+        Assert.Equal("taia_medidor,taua_medidor,tbda_medidor", Scalar("SELECT GROUP_CONCAT(TRIGGER_NAME ORDER BY TRIGGER_NAME) FROM information_schema.TRIGGERS WHERE TRIGGER_SCHEMA = 'fxa_cia'"))
+        Screen.Tsp_Tools_Bars_Tsb_Clear_Warnings.PerformClick()
+        Assert.Equal("", Screen.Txt_Warning.Text)
 
         Screen.Chk_Selection_Exists_Tables.Checked = True
         Screen.Tsp_Tools_Bars_Tsb_Tables.PerformClick()

@@ -28,21 +28,22 @@ Public Class Frm_Cadastro_Cnf_DDA_Tests
         Select_Row(Screen.Dwg_Table_Name, "Tabela", "configuracoes")
         Select_Row(Screen.Dwg_Table_Name_DDA, "Tabela", "fxd_leitura")
         Screen.Dtp_Vigencia.Value = New Date(2026, 3, 1)
-        Screen.Tsp_Barra_Opcoes_Tsb_Salvar.PerformClick()
+        Raise(Screen, "OnKeyDown", New KeyEventArgs(Keys.Control Or Keys.A))
         Assert.Equal("configuracoes|Configurações|Leituras|2026-03-01|1|root", Link("CONCAT_WS('|', `table_name`, `table_comment`, `table_comment_dda`, `vigencia`, `ativo`, `ds_usuario`)"))
         Assert.NotNull(Link("`data_hora_usuario`"))
 
         Dim Id = Link("`id`")
         Select_Row(Screen.Dwg_Cnf_DDA, "Código", Id)
-        Screen.Tsp_Barra_Opcoes_Tsb_Desativar.PerformClick()
+        Raise(Screen, "OnKeyDown", New KeyEventArgs(Keys.Control Or Keys.D))
         Assert.Equal(0, CInt(Link("`ativo`")))
         Select_Row(Screen.Dwg_Cnf_DDA, "Código", Id)
-        Screen.Tsp_Barra_Opcoes_Tsb_Ativar.PerformClick()
+        Raise(Screen, "OnKeyDown", New KeyEventArgs(Keys.Control Or Keys.V))
         Assert.Equal(1, CInt(Link("`ativo`")))
         Select_Row(Screen.Dwg_Cnf_DDA, "Código", Id)
-        Screen.Tsp_Barra_Opcoes_Tsb_Excluir.PerformClick()
+        Raise(Screen, "OnKeyDown", New KeyEventArgs(Keys.Control Or Keys.E))
         Assert.Null(Link("`id`"))
-        Screen.Tsp_Barra_Opcoes_Tsb_Fechar.PerformClick()
+        Raise(Screen, "OnKeyDown", New KeyEventArgs(Keys.Escape))
+        Assert.True(Screen.IsDisposed)
     End Sub
 
     <Fact>

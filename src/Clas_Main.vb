@@ -820,7 +820,7 @@ Next_Loop:
                                 'Verifica se o registro está sendo utilizado em alguma tabela complementar
                                 str_Tabela = IIf(IsDBNull(.Fields("TABLE_NAME").Value) = True, "", .Fields("TABLE_NAME").Value)
                                 str_Campo_Referencia = IIf(IsDBNull(.Fields("COLUMN_NAME").Value) = True, "", .Fields("COLUMN_NAME").Value)
-                                blnExiste = VerificaRegistroTabela(str_Campo_Referencia, str_Tabela, str_Campo_Referencia & "=" & pdbl_Id)
+                                blnExiste = VerificaRegistroTabela(str_Campo_Referencia, "`" & If(pstr_Base_Dados, "").Replace("`", "") & "`.`" & str_Tabela & "`", str_Campo_Referencia & "=" & pdbl_Id)
                                 If blnExiste Then
                                     .MoveLast()
                                 End If

@@ -570,4 +570,8 @@ Public Class Frm_Create_Alter_Prj
         Txt_Warning.Clear()
         Txt_Erros.Clear()
     End Sub
+
+    Private Sub Tsp_Tools_Bars_Tsb_Closed_Click(sender As Object, e As EventArgs) Handles Tsp_Tools_Bars_Tsb_Closed.Click
+        Me.Close()
+    End Sub
 End Class

@@ -37,9 +37,9 @@ Public Class Frm_Create_Views
     Private Sub Tsp_Tools_Bars_Tsb_Tables_Click(sender As Object, e As EventArgs) _
                               Handles Tsp_Tools_Bars_Tsb_Tables.Click
         If Me.Cbx_Schema_Name.Items.Count > 0 Then
-            ' Runs only when an item other than the first is selected. Both -1 (no match from
-            ' FindString at load) and 0 are skipped.
-            If Me.Cbx_Schema_Name.SelectedIndex > 0 Then
+            ' Runs only when an item is selected; -1 (no match from FindString at load) is
+            ' skipped.
+            If Me.Cbx_Schema_Name.SelectedIndex >= 0 Then
                 '----- Carrega as Tabelas
                 Call Load_Tables_Name()
                 ' The list now holds only referenced tables, so Create builds the full joined
@@ -58,7 +58,7 @@ Public Class Frm_Create_Views
     Private Sub Tsp_Tools_Bars_Tsb_All_Tables_Click(sender As Object, e As EventArgs) _
                             Handles Tsp_Tools_Bars_Tsb_All_Tables.Click
         If Me.Cbx_Schema_Name.Items.Count > 0 Then
-            If Me.Cbx_Schema_Name.SelectedIndex > 0 Then
+            If Me.Cbx_Schema_Name.SelectedIndex >= 0 Then
                 '----- Carrega as Tabelas
                 Call Load_All_Tables_Name()
                 ' The list now holds every table, so Create builds the single-table view without

@@ -169,6 +169,9 @@ Public Class Frm_Visualiza_Auditoria
         ' The user filter is joined with AND when an id condition already opened the WHERE clause.
         _ldtb_Parte_Where = _ldtb_Parte_Where & IIf(Me.istr_Filtro.Trim.Length > 0, IIf(_ldtb_Parte_Where.Trim.Length > 0, " AND ", " WHERE ") & Me.istr_Filtro, "")
 
+        ' The period ("De"/"Até") takes whole days, from the start day to the end of the finish day.
+        _ldtb_Parte_Where = _ldtb_Parte_Where & IIf(_ldtb_Parte_Where.Trim.Length > 0, " AND ", " WHERE ") & "`dt_auditoria` BETWEEN '" & Set_Date_MySql(Me.Dtp_Start.Value) & "' AND '" & Set_Date_MySql(Me.Dtp_Finish.Value) & " 23:59:59'"
+
         ' The action filter is added only when at least one action box is unchecked. With all five
         ' checked, no `ds_auditoria` condition is added, so rows with any other value still show.
         ' With none checked, the list stays empty and no condition is added either, so every row

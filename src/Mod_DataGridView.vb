@@ -126,29 +126,6 @@ Public Module Mod_DataGridView
             End With
         End With
 
-        'Formata as Colunas do DataGridView
-        With DataGridView_Owner
-            .DataSource = Ldst_DataSet.Tables.Item(0) 'Da Origem De Dados Ao DataGridView
-            For El_Colunas As Integer = Istr_Columns_Name.GetLowerBound(0) To Istr_Columns_Name.GetUpperBound(0)
-                With .Columns.Item(Istr_Columns_Name(El_Colunas))
-                    .ReadOnly = True 'Torna a informação apresentada Somente Leitura
-                    .HeaderText = Istr_Columns_Friend_Alignment(El_Colunas, 0)
-
-                    'Faz o alinhamento da informação
-                    Select Case Istr_Columns_Friend_Alignment(El_Colunas, 1)
-                        Case "E" 'Esquerda
-                            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                        Case "C" 'Centro
-                            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-                        Case "D" 'Direta
-                            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                        Case Else
-                            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    End Select
-                End With
-            Next
-        End With
-
         'Obtém o Critério
         If Not Istr_Criterion.Trim.Contains("=") Then
             Lstr_Criterion = Istr_Criterion
@@ -219,6 +196,29 @@ Public Module Mod_DataGridView
                 End If
             End With
         End If
+
+        'Formata as Colunas do DataGridView
+        With DataGridView_Owner
+            .DataSource = Ldst_DataSet.Tables.Item(0) 'Da Origem De Dados Ao DataGridView
+            For El_Colunas As Integer = Istr_Columns_Name.GetLowerBound(0) To Istr_Columns_Name.GetUpperBound(0)
+                With .Columns.Item(Istr_Columns_Name(El_Colunas))
+                    .ReadOnly = True 'Torna a informação apresentada Somente Leitura
+                    .HeaderText = Istr_Columns_Friend_Alignment(El_Colunas, 0)
+
+                    'Faz o alinhamento da informação
+                    Select Case Istr_Columns_Friend_Alignment(El_Colunas, 1)
+                        Case "E" 'Esquerda
+                            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                        Case "C" 'Centro
+                            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+                        Case "D" 'Direta
+                            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                        Case Else
+                            .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    End Select
+                End With
+            Next
+        End With
 
         'Habilita o Dgv_Mostrar
         DataGridView_Owner.ResumeLayout()

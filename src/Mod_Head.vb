@@ -79,10 +79,10 @@ Public Module Mod_Head
 
     Public Function Decimal_Only(ByVal sender As Object, ByRef e As KeyPressEventArgs, Optional ByVal Numeric_Precision As Integer = 19, Optional ByVal Numeric_Scale As Integer = 2) As Boolean
         With sender
-            ' Tag is read as "precision;scale", e.g. "10;2". These values override the optional
-            ' parameters.
+            ' Tag is read as "precision;scale", e.g. "10;2". When set, these values override the
+            ' optional parameters.
             Dim Key_Decimal() As String = Split(.Tag, ";")
-            If Not (Key_Decimal Is Nothing) Then
+            If Not (.Tag Is Nothing) Then
                 Numeric_Precision = Key_Decimal(0)
                 Numeric_Scale = Key_Decimal(1)
             End If

@@ -19,6 +19,9 @@ Public Class Formats_Tests
         Assert.Equal("5"c, Key(Sub(E) Decimal_Only(Box, E), "5"c))
         Assert.Equal("1234,", Box.Text)
         Assert.Equal(ControlChars.NullChar, Key(Sub(E) Decimal_Only(Box, E), ","c))
+        Box = New TextBox With {.Text = New String("9"c, 17)}
+        Assert.Equal("5"c, Key(Sub(E) Decimal_Only(Box, E), "5"c))
+        Assert.Equal(New String("9"c, 17) & ",", Box.Text)
 
         Box = New TextBox
         Typed = "."c : SomenteDouble(Typed, Box, False)

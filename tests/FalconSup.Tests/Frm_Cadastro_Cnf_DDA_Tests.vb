@@ -49,7 +49,7 @@ Public Class Frm_Cadastro_Cnf_DDA_Tests
     <Fact>
     Public Sub Status_Bar_Double_Click_Shows_Audit_Of_Links()
         Run_Sql("DROP TABLE IF EXISTS `falcon_audit`.`cnf_dda`",
-                "CREATE TABLE `falcon_audit`.`cnf_dda` (`id_auditoria` int AUTO_INCREMENT PRIMARY KEY, `ds_auditoria` varchar(10), `id` int, `table_name_dda` varchar(64))",
+                "CREATE TABLE `falcon_audit`.`cnf_dda` (`id_auditoria` int AUTO_INCREMENT PRIMARY KEY, `dt_auditoria` datetime DEFAULT CURRENT_TIMESTAMP, `ds_auditoria` varchar(10), `id` int, `table_name_dda` varchar(64))",
                 "INSERT INTO `falcon_audit`.`cnf_dda` (`ds_auditoria`, `id`, `table_name_dda`) VALUES ('Excluído', 5, 'fxd_leitura')")
         Try
             Dim Screen As New Frm_Cadastro_Cnf_DDA()

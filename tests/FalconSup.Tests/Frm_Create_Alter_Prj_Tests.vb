@@ -28,7 +28,8 @@ Public Class Frm_Create_Alter_Prj_Tests
         Assert.Equal("", Screen.Txt_Erros.Text)
         Screen.Tsp_Tools_Bars_Tsb_Clear_Warnings.PerformClick()
         Assert.Equal("", Screen.Txt_Warning.Text)
-        Screen.Close()
+        Screen.Tsp_Tools_Bars_Tsb_Closed.PerformClick()
+        Assert.True(Screen.IsDisposed)
 
         Assert.Equal("id,id_prj,sg_prj,ds_prj,id_tipo_prj_movto_item,sg_tipo_prj_movto_item,ds_tipo_prj_movto_item,id_fxp_poste,sg_fxp_poste,ds_fxp_poste",
                      Scalar("SELECT GROUP_CONCAT(COLUMN_NAME ORDER BY ORDINAL_POSITION) FROM information_schema.COLUMNS WHERE TABLE_SCHEMA = 'falcon_cia' AND TABLE_NAME = 'prj_fxp_poste'"))

@@ -38,6 +38,19 @@ Public Class Frm_Create_Views_Tests
     End Sub
 
     <Fact>
+    Public Sub First_Schema_Of_The_List_Loads_Its_Tables()
+        Dim Screen As New Frm_Create_Views
+        Screen.Show()
+        Screen.Cbx_Schema_Name.SelectedIndex = 0
+        Screen.Tsp_Tools_Bars_Tsb_All_Tables.PerformClick()
+        Assert.True(Screen.Chk_Simple.Checked)
+        Assert.Equal(Scalar("SELECT COUNT(*) FROM information_schema.TABLES WHERE TABLE_SCHEMA = '" & Screen.Cbx_Schema_Name.Text & "'"), CLng(Screen.Clb_Tables.Items.Count))
+        Screen.Tsp_Tools_Bars_Tsb_Tables.PerformClick()
+        Assert.False(Screen.Chk_Simple.Checked)
+        Screen.Close()
+    End Sub
+
+    <Fact>
     Public Sub Special_Drops_Repeated_Columns_And_Simple_Keeps_One_Table()
         Dim Screen As New Frm_Create_Views
         Screen.Show()

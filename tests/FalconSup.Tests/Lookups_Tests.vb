@@ -12,11 +12,15 @@ Public Class Lookups_Tests
                 "DELETE FROM `search_setting` WHERE `table_name` = 'fxl_poste'",
                 "INSERT INTO `search_setting` (`schema_name`, `table_name`, `column_name`, `column_friend`, `order`) VALUES" &
                 " ('fxl', 'fxl_poste', 'altura', 'Altura', 2), ('fxl_cia', 'fxl_poste', 'id', 'Código', 1), ('fxl_cia', 'fxl_poste', 'dt_cadastro', 'Cadastro', 3), ('outro', 'fxl_poste', 'x', 'X', 0)",
-                "INSERT INTO `nss`.`sistemas` (`id`, `prefixo_tabelas`) VALUES (901, 'fxl')")
+                "INSERT INTO `nss`.`sistemas` (`id`, `prefixo_tabelas`) VALUES (901, 'fxl')",
+                "CREATE TABLE `nss`.`fxl_tipo` (`id_tipo` int PRIMARY KEY)",
+                "CREATE TABLE `nss`.`fxl_poste` (`id` int PRIMARY KEY, `id_tipo` int, CONSTRAINT `fk_fxl_poste_tipo` FOREIGN KEY (`id_tipo`) REFERENCES `fxl_tipo` (`id_tipo`))",
+                "INSERT INTO `nss`.`fxl_tipo` VALUES (1), (2)", "INSERT INTO `nss`.`fxl_poste` VALUES (1, 2)")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Run_Sql("DROP TABLE IF EXISTS `falcon_cia`.`poste`", "DROP TABLE IF EXISTS `falcon_cia`.`tipo`", "DELETE FROM `search_setting` WHERE `table_name` = 'fxl_poste'", "DELETE FROM `nss`.`sistemas` WHERE `id` = 901")
+        Run_Sql("DROP TABLE IF EXISTS `falcon_cia`.`poste`", "DROP TABLE IF EXISTS `falcon_cia`.`tipo`", "DELETE FROM `search_setting` WHERE `table_name` = 'fxl_poste'", "DELETE FROM `nss`.`sistemas` WHERE `id` = 901",
+                "DROP TABLE IF EXISTS `nss`.`fxl_poste`", "DROP TABLE IF EXISTS `nss`.`fxl_tipo`")
     End Sub
 
     <Fact>
@@ -57,6 +61,7 @@ Public Class Lookups_Tests
         Assert.True(Verifica_Registro_Em_Uso("falcon_cia", "tipo", 1))
         Assert.False(Verifica_Registro_Em_Uso("falcon_cia", "tipo", 3))
         Assert.False(Verifica_Registro_Em_Uso("falcon_cia", "tipo", 1, {"poste"}))
+        Assert.Empty(Close_Dialogs(Sub() Assert.True(Verifica_Registro_Em_Uso("nss", "fxl_tipo", 2))))
         Assert.Equal("Concreto", GetValorCampoTabela("`descricao`", "`falcon_cia`.`tipo`", "`id_tipo` = 1"))
         Assert.Equal("nada", GetValorCampoTabela("`descricao`", "`falcon_cia`.`tipo`", "`id_tipo` = 3", "nada"))
         Assert.Equal("Tipos de poste", Clas_Main.Get_Table_Comment("`tipo`", "falcon_cia"))

@@ -27,13 +27,14 @@ Public Class Mod_DataGridView_Tests
                                  {"id", "descricao", "altura", "dt_cadastro"}, {"descricao"}, "falcon_cia", Status, "`id`")
     End Sub
 
-    ''' <summary>The rows of the table the grid is bound to (Mono's grid does not redraw rows added inside BeginLoadData/EndLoadData).</summary>
+    ''' <summary>The rows of the table the grid is bound to.</summary>
     Private Function Rows() As System.Data.DataRow()
         Return DirectCast(Grid.DataSource, System.Data.DataTable).Rows.Cast(Of System.Data.DataRow).ToArray
     End Function
 
+    ''' <summary>The ids of the rows the grid shows.</summary>
     Private Function Ids() As String
-        Return String.Join(",", Rows.Select(Function(R) R("id")))
+        Return String.Join(",", Grid.Rows.Cast(Of DataGridViewRow).Where(Function(R) Not R.IsNewRow).Select(Function(R) R.Cells("id").Value))
     End Function
 
     <Fact>

@@ -1,6 +1,7 @@
 #!/usr/bin/env bash
 # Prepares this machine for FalconSup: starts a MariaDB server on 127.0.0.1 (data in a temporary
-# folder) unless one already answers there, loads database/falcon_sup.sql, and writes the
+# folder, non-strict sql_mode as the program expects) unless one already answers there, loads
+# database/falcon_sup.sql and the error-log server stand-in (stubs/Error_Log), and writes the
 # connection settings into Mono's registry with the installer stand-in (stubs/Setup_Registry).
 set -eu
 HOST=127.0.0.1
@@ -17,12 +18,13 @@ if ! client mariadb-admin ping >/dev/null 2>&1; then
     mariadb-install-db --no-defaults --datadir="$DATA" --auth-root-authentication-method=normal >/dev/null
   fi
   mariadbd --no-defaults --datadir="$DATA" --socket="$DATA.sock" --port="$PORT" --bind-address="$HOST" \
-    --user=root >"$DATA.log" 2>&1 &
+    --user=root --sql-mode=NO_ENGINE_SUBSTITUTION >"$DATA.log" 2>&1 &
   for _ in $(seq 60); do
     client mariadb-admin ping >/dev/null 2>&1 && break
     sleep 1
   done
 fi
 client mariadb < "$here/database/falcon_sup.sql"
+client mariadb < "$here/stubs/Error_Log/error_log_db.sql"
 dotnet build -v q -nologo "$here/stubs/Setup_Registry/Setup_Registry.vbproj" >/dev/null
 mono "$here/stubs/Setup_Registry/bin/Debug/net48/Setup_Registry.exe" "$HOST" "$PORT" "$USER_NAME" "$PASSWORD" "$SCHEMA"

@@ -472,6 +472,8 @@ Public Class Clas_MySQL
             End With
             '------------------------------------------ Execução Mysql Online
         Catch ex As Exception
+        Finally
+            If Adodb_Connection_Online.State = ADODB.ObjectStateEnum.adStateOpen Then Adodb_Connection_Online.Close()
         End Try
     End Sub
 

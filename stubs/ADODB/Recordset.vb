@@ -49,7 +49,7 @@ Public Class Recordset
     End Sub
 
     ''' <summary>Runs the text on the connection and keeps the first result's rows; no rows leaves it closed.</summary>
-    Friend Function Load(Connection As Connection, CommandText As String) As Integer
+    Friend Function Load(Connection As Connection, CommandText As String, Optional Parameters As IList(Of Object) = Nothing) As Integer
         Owner = Connection
         _Source = CommandText
         Return Connection.Run(CommandText,
@@ -72,7 +72,7 @@ Public Class Recordset
                     Rows.Add(Values)
                 Loop
                 _State = ObjectStateEnum.adStateOpen
-            End Sub)
+            End Sub, Parameters)
     End Function
 
     ''' <summary>ADO's type for the driver's type name, as the MySQL ODBC driver reports them.</summary>

@@ -87,20 +87,25 @@ Public Class Frm_Create_Tables_Audit_Tests
     End Sub
 
     <Fact>
-    Public Sub Adjust_Adds_Not_Null_Column_Without_Default_And_Recreates_Triggers()
+    Public Sub Adjust_Carries_Type_Change_And_New_Not_Null_Column_Past_Audit_Nulls()
         ' Adjust reads the source columns from the connected schema.
         Run_Sql("DROP TABLE IF EXISTS `falcon_cia`.`fxa_rede`", "DROP TABLE IF EXISTS `falcon_audit`.`fxa_rede`",
-                "CREATE TABLE `falcon_cia`.`fxa_rede` (`id` int NOT NULL AUTO_INCREMENT PRIMARY KEY, `nome` varchar(20) NOT NULL)")
+                "CREATE TABLE `falcon_cia`.`fxa_rede` (`id` int NOT NULL AUTO_INCREMENT PRIMARY KEY, `nome` varchar(20) NOT NULL, `sigla` varchar(5) NOT NULL DEFAULT '')",
+                "INSERT INTO `falcon_cia`.`fxa_rede` (`nome`, `sigla`) VALUES ('R0', 'S0')")
         Try
             Dim Screen = Open_Screen("falcon_cia", "fxa_rede")
             Screen.Tsp_Tools_Bars_Tsb_Create.PerformClick()
-            Run_Sql("ALTER TABLE `falcon_cia`.`fxa_rede` ADD COLUMN `fase` varchar(3) NOT NULL COMMENT 'Fase' AFTER `nome`")
+            Screen.Tsp_Tools_Bars_Tsb_Nullale.PerformClick()
+            ' The update row holds NULL in the unchanged `sigla`.
+            Run_Sql("UPDATE `falcon_cia`.`fxa_rede` SET `nome` = 'R9'",
+                    "ALTER TABLE `falcon_cia`.`fxa_rede` MODIFY `sigla` varchar(10) NOT NULL DEFAULT '', ADD COLUMN `fase` varchar(3) NOT NULL COMMENT 'Fase' AFTER `sigla`")
             Screen.Tsp_Tools_Bars_Tsb_Alter_Table_Audit.PerformClick()
             Assert.Equal("", Screen.Txt_Erros.Text)
             Screen.Close()
 
-            Run_Sql("INSERT INTO `falcon_cia`.`fxa_rede` (`nome`, `fase`) VALUES ('R1', 'ABC')")
-            Assert.Equal({"Incluído|R1|ABC"}, Audit_Rows("SELECT `ds_auditoria`, `nome`, `fase` FROM `falcon_audit`.`fxa_rede`"))
+            Assert.Equal("varchar(10)", Scalar("SELECT COLUMN_TYPE FROM information_schema.COLUMNS WHERE TABLE_SCHEMA = 'falcon_audit' AND TABLE_NAME = 'fxa_rede' AND COLUMN_NAME = 'sigla'"))
+            Run_Sql("INSERT INTO `falcon_cia`.`fxa_rede` (`nome`, `sigla`, `fase`) VALUES ('R1', 'S1', 'ABC')")
+            Assert.Equal({"Alterado|R0|", "Incluído|R1|ABC"}, Audit_Rows("SELECT `ds_auditoria`, `nome`, `fase` FROM `falcon_audit`.`fxa_rede` ORDER BY `id_auditoria`"))
         Finally
             Run_Sql("DROP TABLE IF EXISTS `falcon_cia`.`fxa_rede`", "DROP TABLE IF EXISTS `falcon_audit`.`fxa_rede`")
         End Try

@@ -24,12 +24,12 @@ Public Class Frm_Pesquisa_Simples_Tests
         Run_Sql("DROP TABLE IF EXISTS `falcon_cia`.`fxs_poste`",
                 "CREATE TABLE `falcon_cia`.`fxs_poste` (`id` int PRIMARY KEY, `sigla` varchar(10), `descricao` varchar(50), `zlc` varchar(11))",
                 "INSERT INTO `falcon_cia`.`fxs_poste` VALUES (1, 'PA', 'Poste alto de concreto', '00102000123'), (2, 'PB', 'Poste baixo', '00102000124'), (3, 'PC', 'Cruzeta alta', '00203000123')",
-                "DELETE FROM `falcon_cia`.`cnf_user_search_filter` WHERE `id_user` = 0")
+                "DELETE FROM `falcon_cia`.`cnf_user_search_filter` WHERE `id_user` = " & Usuario.Id)
         Owner.Show()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Run_Sql("DROP TABLE IF EXISTS `falcon_cia`.`fxs_poste`", "DELETE FROM `falcon_cia`.`cnf_user_search_filter` WHERE `id_user` = 0")
+        Run_Sql("DROP TABLE IF EXISTS `falcon_cia`.`fxs_poste`", "DELETE FROM `falcon_cia`.`cnf_user_search_filter` WHERE `id_user` = " & Usuario.Id)
         Owner.Close()
     End Sub
 

@@ -59,8 +59,7 @@ Public Class Images_Tests
                      {Photo, Front, Side, Rear}.Select(Function(P) DirectCast(P.Image, Bitmap).GetPixel(0, 0).ToArgb).ToArray)
 
         Run_Sql("UPDATE `falcon_cia`.`empresa` SET `logotipo` = 0x" & BitConverter.ToString(Png(Color.Blue)).Replace("-", ""))
-        Tables_Prefix = "falcon"
-        Assert.Equal(New Size(600, 202), Get_Logo_Company_ListView("cia").Size)
+        Assert.Equal(New Size(600, 202), Get_Logo_Company_ListView(Empresa.Sigla).Size)
         Dim Rst As New ADODB.Recordset
         Assert.True(Query_Consult("SELECT `logotipo` FROM `empresa`", Rst))
         Assert.Equal(New Size(600, 202), Get_ImageList_Stream(Rst, "logotipo").Size)

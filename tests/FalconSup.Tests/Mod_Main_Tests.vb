@@ -3,13 +3,19 @@ Public Class Mod_Main_Tests
     <Fact>
     Public Sub Start_Loads_Integration_Schemas_And_User()
         Connect_Test()
-        Disconnect()
-        Assert.True(Mod_Main.Connect_Database())
-        Assert.Equal("falcon_cia", Integracao.BD_Falcon)
-        Assert.Equal("dda_nss", Integracao.BD_Dda_Nss)
-        Assert.Equal("falcon_audit", Integracao.BD_Audit_Nss)
-        Assert.Equal("root", Usuario.Login)
-        Assert.StartsWith(Usuario.Id & "_", Usuario.Identify)
+        Run_Sql("INSERT INTO `nss`.`usuarios` (`id`, `nome`) VALUES (906, 'outro'), (907, 'root')")
+        Try
+            Disconnect()
+            Assert.True(Mod_Main.Connect_Database())
+            Assert.Equal("falcon_cia", Integracao.BD_Falcon)
+            Assert.Equal("dda_nss", Integracao.BD_Dda_Nss)
+            Assert.Equal("falcon_audit", Integracao.BD_Audit_Nss)
+            Assert.Equal("root", Usuario.Login)
+            Assert.Equal(907, Usuario.Id)
+            Assert.StartsWith("907_", Usuario.Identify)
+        Finally
+            Run_Sql("DELETE FROM `nss`.`usuarios` WHERE `id` IN (906, 907)")
+        End Try
     End Sub
 
     <Fact>

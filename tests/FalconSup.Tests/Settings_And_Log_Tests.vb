@@ -38,6 +38,15 @@ Public Class Settings_And_Log_Tests
     End Sub
 
     <Fact>
+    Public Sub Script_Update_Keeps_Accented_Text()
+        Integracao.BD_Medicao = "fxu_medicao"
+        IO.File.WriteAllText(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(Clas_Main).Assembly.Location), "fxu_acento.sql"),
+            "--- BEG #1" & vbCrLf & "CREATE TABLE `{medicao}`.`v2` AS SELECT 'medição' `nome`;" & vbCrLf & "--- END" & vbCrLf)
+        Assert.True(Update_Version_Database("fxu_acento.sql", "fxu"))
+        Assert.Equal("medição", Scalar("SELECT `nome` FROM `fxu_medicao`.`v2`"))
+    End Sub
+
+    <Fact>
     Public Sub Script_Blocks_Become_Events_While_Scheduler_Runs()
         Integracao.BD_Medicao = "fxu_medicao"
         Write_Script("fxu_update.sql")
@@ -90,20 +99,15 @@ Public Class Settings_And_Log_Tests
 
     <Fact>
     Public Sub Errors_Are_Logged_Locally_And_Online()
-        Dim Host = Mysql_Host_Name_Online
-        Run_Sql("DROP DATABASE IF EXISTS `error_log_db`", "CREATE DATABASE `error_log_db`",
-                "CREATE TABLE `error_log_db`.`erro` (`id` int AUTO_INCREMENT PRIMARY KEY, `cod_usuario` int, `login_usuario` varchar(50), `descricao` text, `codigo_empresa` varchar(20), `nome_empresa` varchar(255)," &
-                " `sql` text, `data` datetime, `nome_computador` varchar(100), `mac_address` varchar(255), `sistema` varchar(50), `versao` varchar(30), `form` varchar(100), `versao_odbc` varchar(30))",
-                "CREATE USER IF NOT EXISTS '" & MySql_User_Name_Online & "'@'localhost' IDENTIFIED BY '" & MySql_PassWord_Online & "'",
-                "GRANT INSERT ON `error_log_db`.* TO '" & MySql_User_Name_Online & "'@'localhost'")
+        ' The online server (the shipped stand-in) refuses the first error's row; the next one still reaches it.
+        Run_Sql("ALTER TABLE `error_log_db`.`erro` ADD CONSTRAINT `fx_recusa` CHECK (`descricao` <> 'Falha recusada')")
         Try
-            Mysql_Host_Name_Online = "127.0.0.1"
+            Record_Errors("Falha recusada", "SELECT 'x'")
             Record_Errors("Falha de teste", "SELECT 'x'")
             Assert.Equal("root|SELECT 'x'", Scalar("SELECT CONCAT_WS('|', `login_usuario`, `sql`) FROM `erro` WHERE `descricao` = 'Falha de teste'"))
             Assert.Equal("FalconSup|Companhia|1.0.0.0", Scalar("SELECT CONCAT_WS('|', `sistema`, `nome_empresa`, `versao`) FROM `error_log_db`.`erro` WHERE `descricao` = 'Falha de teste'"))
         Finally
-            Mysql_Host_Name_Online = Host
-            Run_Sql("DELETE FROM `erro` WHERE `descricao` = 'Falha de teste'", "DROP DATABASE `error_log_db`", "DROP USER '" & MySql_User_Name_Online & "'@'localhost'")
+            Run_Sql("ALTER TABLE `error_log_db`.`erro` DROP CONSTRAINT `fx_recusa`", "DELETE FROM `erro` WHERE `descricao` LIKE 'Falha %'", "DELETE FROM `error_log_db`.`erro` WHERE `descricao` LIKE 'Falha %'")
         End Try
     End Sub
 

@@ -38,7 +38,8 @@ Public Module Mod_Main
         Empresa.Razao_Social = GetValorCampoTabela("`razao_social`", "`empresa`", "`id_empresa` = " & Empresa.Id_Empresa, "")
         System_Name = My.Application.Info.ProductName
         Initialize_Schema_Name_Integration("configuracoes")
-        ' The logged user's id is the `usuarios` row of the domain schema named as the login; 0 when there is none.
+        ' The logged user's id is the `usuarios` row of the domain schema named as the login; 0 when
+        ' there is none.
         Dim User_Command As New ADODB.Command With {.ActiveConnection = Adodb_Connection, .CommandText = "SELECT `id` FROM `" & Integracao.BD_Dominio.Replace("`", "") & "`.`usuarios` WHERE `nome` = ?"}
         Dim User_Recordset As ADODB.Recordset = User_Command.Execute(Nothing, New Object() {Usuario.Login})
         Usuario.Id = If(User_Recordset.State = ADODB.ObjectStateEnum.adStateOpen AndAlso User_Recordset.RecordCount > 0, User_Recordset.Fields("id").Value, 0)

@@ -103,6 +103,7 @@ Public Class Clas_Main
         Dim Localkey As RegistryKey = Nothing
         Localkey = My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\ODBC\ODBCINST.INI\ODBC Drivers", RegistryKeyPermissionCheck.Default, RegistryRights.ExecuteKey)
         Dim ValueNames As String() = Localkey.GetValueNames
+        Localkey.Close()
         For Each NameOfValue In ValueNames
             If NameOfValue.ToString.ToLower.Contains("mysql odbc") = True Then
                 Driver = NameOfValue.ToString
@@ -153,7 +154,7 @@ Public Class Clas_Main
 
     Private Shared Function Format_Mac_Address(Mac_Address As String) As String
         If Not Mac_Address.Trim.Length < 12 Then
-            Return Mac_Address.Substring(0, 2) + ":" + Mac_Address.Substring(2, 2) + ":" + Mac_Address.Substring(4, 2) + ":" + Mac_Address.Substring(6, 2) + ":" + Mac_Address.Substring(8, 2) + ":" + Mac_Address.Substring(10, 2) + ":"
+            Return Mac_Address.Substring(0, 2) + ":" + Mac_Address.Substring(2, 2) + ":" + Mac_Address.Substring(4, 2) + ":" + Mac_Address.Substring(6, 2) + ":" + Mac_Address.Substring(8, 2) + ":" + Mac_Address.Substring(10, 2)
         Else
             Return Mac_Address
         End If
@@ -161,7 +162,7 @@ Public Class Clas_Main
 
     Public Shared Function Get_User_Identify() As String
         Dim mac_Ad() As String = Split(Get_Mac_Address(), "]")
-        Return Usuario.Id & "_" & Format(Now, "yyyyMMddhhmmss") & "_" & Mod_Head.Remove_Character_Special(mac_Ad(0)).Replace(" ", "").ToLower
+        Return Usuario.Id & "_" & Format(Now, "yyyyMMddHHmmss") & "_" & Mod_Head.Remove_Character_Special(mac_Ad(0)).Replace(" ", "").ToLower
     End Function
 
     Public Shared Function Crypt(Texto As String) As String
@@ -480,7 +481,11 @@ Public Class Clas_Main
                                     Clas_MySQL.Adodb_Connection.Execute(strActual_Comparison_Column)
                                     Retorno = True
                                 Catch ex As Exception
+                                    ' A versão não avança e os blocos seguintes esperam: o bloco que falhou
+                                    ' roda de novo na próxima atualização
                                     Clas_MySQL.Record_Errors("Erro na atualização Versão: (" & bytVersao_Script & "): " & ex.Message, strActual_Comparison_Column)
+                                    Retorno = False
+                                    Exit Do
                                 End Try
 
                                 strSistemaVersaoBancoDados = bytVersao_Script
@@ -502,6 +507,7 @@ Next_Loop:
             Return Retorno
 
         Catch ex As Exception
+            If objArquivo IsNot Nothing Then objArquivo.Close()
             Clas_MySQL.Record_Errors("Erro na atualização Versão: (" & bytVersao_Script & "): " & ex.Message, strActual_Comparison_Column)
             Return False
         End Try
@@ -682,6 +688,7 @@ Next_Loop:
                             If .RecordCount > 0 Then
                                 str_Return = IIf(IsDBNull(rstConsult.Fields("TABLE_COMMENT").Value), table_name, rstConsult.Fields("TABLE_COMMENT").Value)
                             End If
+                            .Close()
                         End If
                     End With
                 End If

@@ -106,12 +106,18 @@ Public Class Clas_MySQL
         End Try
     End Function
 
-    Public Shared Function Query_Consult(ByVal Query As String, ByRef Adodb_Recordset As ADODB.Recordset, Optional ByVal Show_Error As Boolean = True, Optional Record_Error As Boolean = True) As Boolean
+    Public Shared Function Query_Consult(ByVal Query As String, ByRef Adodb_Recordset As ADODB.Recordset, Optional ByVal Show_Error As Boolean = True, Optional Record_Error As Boolean = True, Optional ByVal Parameters As Object() = Nothing) As Boolean
         Try
             With Adodb_Command
                 .ActiveConnection = Adodb_Connection
                 .CommandType = ADODB.CommandTypeEnum.adCmdText
                 .CommandText = Query
+                ' Parameters holds the values of the "?" marks of the query, in order.
+                If Parameters IsNot Nothing Then
+                    For Each Value As Object In Parameters
+                        .Parameters.Append(.CreateParameter(, ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, Len(Value), Value))
+                    Next
+                End If
             End With
             With Adodb_Recordset
                 .LockType = ADODB.LockTypeEnum.adLockOptimistic
@@ -123,12 +129,12 @@ Public Class Clas_MySQL
             End With
             Return True
         Catch ex As Exception
-            ' VB's Or evaluates all three tests, so Errors(0) is read even when a message test
-            ' already matched. 2006 is MySQL's "server has gone away" client error.
-            If ex.Message.ToLower.Contains("mysql server has gone away") Or Adodb_Connection.Errors(0).NativeError = 2006 Or ex.Message.ToLower.Contains("lost connection") Then
+            ' Errors(0) is read only when the failure left an ADO error. 2006 is MySQL's "server
+            ' has gone away" client error.
+            If ex.Message.ToLower.Contains("mysql server has gone away") OrElse (Adodb_Connection.Errors.Count > 0 AndAlso Adodb_Connection.Errors(0).NativeError = 2006) OrElse ex.Message.ToLower.Contains("lost connection") Then
                 If Try_Connect() Then
                     ' After a successful reconnect the same query is run again with the same
-                    ' options and the same recordset.
+                    ' options, the same recordset and the parameters still on the command.
                     Return Query_Consult(Query, Adodb_Recordset, Show_Error, Record_Error)
                 Else
                     MessageBox.Show("A conexão com o banco de dados foi perdida!" & vbNewLine & "Feche o aplicativo e abra novamente.", Default_MessageBox_System, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -142,6 +148,11 @@ Public Class Clas_MySQL
                 If Record_Error Then Record_Errors("Erro na função Consultar(" & MySql_Schema_Name & "): " & ex.Message, Query)
                 Return False
             End If
+        Finally
+            ' The shared command keeps no parameter for the next query.
+            Do While Adodb_Command.Parameters.Count > 0
+                Adodb_Command.Parameters.Delete(0)
+            Loop
         End Try
     End Function
 
@@ -164,7 +175,7 @@ Public Class Clas_MySQL
             End With
             Return ""
         Catch ex As Exception
-            If ex.Message.ToLower.Contains("mysql server has gone away") Or Adodb_Connection.Errors(0).NativeError = 2006 Or ex.Message.ToLower.Contains("lost connection") Then
+            If ex.Message.ToLower.Contains("mysql server has gone away") OrElse (Adodb_Connection.Errors.Count > 0 AndAlso Adodb_Connection.Errors(0).NativeError = 2006) OrElse ex.Message.ToLower.Contains("lost connection") Then
                 If Try_Connect() Then
                     Return Query_Consult_Result_Message(Query, Adodb_Recordset)
                 Else
@@ -216,7 +227,7 @@ Public Class Clas_MySQL
             Adodb_Connection.Execute(Query, Records_Affected)
             Return True
         Catch ex As Exception
-            If ex.Message.ToLower.Contains("mysql server has gone away") Or Adodb_Connection.Errors(0).NativeError = 2006 Or ex.Message.ToLower.Contains("lost connection") Then
+            If ex.Message.ToLower.Contains("mysql server has gone away") OrElse (Adodb_Connection.Errors.Count > 0 AndAlso Adodb_Connection.Errors(0).NativeError = 2006) OrElse ex.Message.ToLower.Contains("lost connection") Then
                 If Try_Connect() Then
                     Return Execute(Query, Show_Error, Record_Error, Records_Affected)
                 Else
@@ -296,7 +307,8 @@ Public Class Clas_MySQL
     Public Shared Function Get_Date_Hour_MySQL() As Date
         Dim Recordset_Date_Hour As New ADODB.Recordset
         If Query_Consult("SELECT CURRENT_TIMESTAMP() ", Recordset_Date_Hour) Then
-            Return Recordset_Date_Hour.Fields(0).Value
+            Get_Date_Hour_MySQL = Recordset_Date_Hour.Fields(0).Value
+            Recordset_Date_Hour.Close()
         Else
             ' If the query fails, the local clock is used instead of the server's.
             Return Now
@@ -415,8 +427,7 @@ Public Class Clas_MySQL
               ", `versao`= '" & Set_String_MySql(Application.ProductVersion, True) & "'"
         Try
             ' For a wait form ("frm" plus "aguarde" in its name) the owner form is recorded, since
-            ' the work came from there. With no active form or owner the exception leaves `form`
-            ' empty.
+            ' the work came from there. With no active form the exception leaves `form` empty.
             If System.Windows.Forms.Form.ActiveForm.Name.ToLower.Contains("frm") And System.Windows.Forms.Form.ActiveForm.Name.ToLower.Contains("aguarde") Then
                 If System.Windows.Forms.Form.ActiveForm.Owner IsNot Nothing Then
                     SQL &= ", `form` = '" & Set_String_MySql(System.Windows.Forms.Form.ActiveForm.Owner.Name, True) & "'"
@@ -424,13 +435,16 @@ Public Class Clas_MySQL
                     SQL &= ", `form` = '" & Set_String_MySql(System.Windows.Forms.Form.ActiveForm.Name, True) & "'"
                 End If
             Else
-                SQL &= ", `form` = '" & Set_String_MySql(System.Windows.Forms.Form.ActiveForm.Owner.Name, True) & "'"
+                SQL &= ", `form` = '" & Set_String_MySql(System.Windows.Forms.Form.ActiveForm.Name, True) & "'"
             End If
         Catch ex As Exception
             SQL &= ", `form` = ''"
         End Try
         'Grava no local
-        Adodb_Connection.Execute(SQL)
+        Try
+            Adodb_Connection.Execute(SQL)
+        Catch ex As Exception
+        End Try
 
         'Online, gravar
         SQL = "  `cod_usuario` = " & Usuario.Id &

@@ -64,12 +64,15 @@ Public Class Clas_Oracle
                 ' takes the MSDAORA.1 string below. Any other name builds the ODBC string above. A
                 ' Nothing driver throws here and ends in the error message.
                 If Driver_Oracle.Trim.Length > 0 And Driver_Oracle.Trim <> "OraOLEDB.Oracle" Then
-                    ' Only the ODBC branch sets read-only mode and client-side cursors.
+                    ' Only the ODBC branch sets read-only mode and client-side cursors; the other
+                    ' branch puts back ADO's defaults.
                     .Mode = ADODB.ConnectModeEnum.adModeRead
                     .CursorLocation = ADODB.CursorLocationEnum.adUseClient
                     .ConnectionString = Connection_String
                     .Errors.Clear()
                 Else
+                    .Mode = ADODB.ConnectModeEnum.adModeUnknown
+                    .CursorLocation = ADODB.CursorLocationEnum.adUseServer
                     Connection_String = "Provider=MSDAORA.1;" & _
                                         "Password=" & Password & ";" & _
                                         "User ID=" & User_Name & ";" & _

@@ -65,7 +65,10 @@ Public Class Frm_Aguarde
     Private Sub Form_With()
         ' The form only ever widens: text measuring 600 makes it 650 wide, while text up to 450
         ' leaves the designer width unchanged.
-        Dim l_largura_texto As SizeF = Me.CreateGraphics().MeasureString(lbMensagem.Text, lbMensagem.Font)
+        Dim l_largura_texto As SizeF
+        Using l_Graphics As Graphics = Me.CreateGraphics()
+            l_largura_texto = l_Graphics.MeasureString(lbMensagem.Text, lbMensagem.Font)
+        End Using
         If l_largura_texto.Width + 50 > 500 Then
             Me.Width = CInt(l_largura_texto.Width + 50)
         End If

@@ -65,7 +65,10 @@ Public Class Frm_Aguarde_Falcon
             Clas_Main.Center_Form_By_Owner(Me, Me.Owner)
             Me.Owner.Enabled = False
         End If
-        Dim sizeString As SizeF = Me.CreateGraphics().MeasureString(Me.Lbl_Mensage.Text, Me.Lbl_Mensage.Font)
+        Dim sizeString As SizeF
+        Using Graphics_Text As Graphics = Me.CreateGraphics()
+            sizeString = Graphics_Text.MeasureString(Me.Lbl_Mensage.Text, Me.Lbl_Mensage.Font)
+        End Using
         ' Widens the window to the text width plus 50 px once that passes 500. For example, text
         ' 620 px wide gives a 670 px window. Shorter text keeps the designer width.
         If sizeString.Width + 50 > 500 Then Me.Width = CInt(sizeString.Width + 50)

@@ -244,26 +244,34 @@ Public Class Frm_Cadastro_Cnf_DDA
         Dim ldbl_Codigo As Double = 0
         Dim lstr_Command As String = ""
 
-        With Dwg_Cnf_DDA
-            If .Rows.Count > 0 Then
+        Try
 
-                If .SelectedRows.Count = 1 Then
-                    ldbl_Codigo = CDbl(.SelectedRows(0).Cells("Código").Value.ToString)
-                    lstr_Command = "DELETE FROM " & Clas_Main.Integracao.BD_Falcon & "." & Istr_Table_Name & " WHERE `id` = " & ldbl_Codigo
-                    Clas_MySQL.Adodb_Connection.Execute(lstr_Command)
+            With Dwg_Cnf_DDA
+                If .Rows.Count > 0 Then
 
-                    ' MySQL raises an AUTO_INCREMENT set below the current maximum to max+1, so
-                    ' only ids freed at the top are reused. For example, with ids 1 to 5, deleting
-                    ' 5 makes the next id 5 again, while deleting 3 leaves it at 6.
-                    Clas_MySQL.Adodb_Connection.Execute("ALTER TABLE " & Clas_Main.Integracao.BD_Falcon & "." & Istr_Table_Name & " AUTO_INCREMENT = 1")
+                    If .SelectedRows.Count = 1 Then
+                        ldbl_Codigo = CDbl(.SelectedRows(0).Cells("Código").Value.ToString)
+                        lstr_Command = "DELETE FROM " & Clas_Main.Integracao.BD_Falcon & "." & Istr_Table_Name & " WHERE `id` = " & ldbl_Codigo
+                        Clas_MySQL.Adodb_Connection.Execute(lstr_Command)
 
-                    Carrega_Configuracoes_Tabelas()
-                Else
-                    MessageBox.Show("Você precisa selecionar um registro para poder excluir!", Clas_Main.Default_MessageBox_System, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        ' MySQL raises an AUTO_INCREMENT set below the current maximum to max+1, so
+                        ' only ids freed at the top are reused. For example, with ids 1 to 5, deleting
+                        ' 5 makes the next id 5 again, while deleting 3 leaves it at 6.
+                        Clas_MySQL.Adodb_Connection.Execute("ALTER TABLE " & Clas_Main.Integracao.BD_Falcon & "." & Istr_Table_Name & " AUTO_INCREMENT = 1")
+
+                        Carrega_Configuracoes_Tabelas()
+                    Else
+                        MessageBox.Show("Você precisa selecionar um registro para poder excluir!", Clas_Main.Default_MessageBox_System, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    End If
+
                 End If
+            End With
 
-            End If
-        End With
+        Catch ex As Exception
+            MessageBox.Show("Erro: " & ex.Message, Clas_Main.Default_MessageBox_System, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            ' The delete may have run before the error, so the link grid is reloaded.
+            Carrega_Configuracoes_Tabelas()
+        End Try
 
     End Sub
 

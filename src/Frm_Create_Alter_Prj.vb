@@ -159,8 +159,8 @@ Public Class Frm_Create_Alter_Prj
         Catch ex As Exception
             With Adodb_Connection
                 If .Errors.Count > 0 Then
-                    Set_Msg_Warning("Error: " & .Errors.ToString)
-                    Set_Msg_Warning_Erros("Error Drop Table Table: " & "prj_" & Table_Name & " - " & .Errors.ToString)
+                    Set_Msg_Warning("Error: " & .Errors(.Errors.Count - 1).Description)
+                    Set_Msg_Warning_Erros("Error Drop Table Table: " & "prj_" & Table_Name & " - " & .Errors(.Errors.Count - 1).Description)
                 Else
                     Set_Msg_Warning("Error: " & ex.Message)
                     Set_Msg_Warning_Erros("Error Drop Table Table: " & "prj_" & Table_Name & " - " & ex.Message)
@@ -243,8 +243,8 @@ Public Class Frm_Create_Alter_Prj
         Catch ex As Exception
             With Adodb_Connection
                 If .Errors.Count > 0 Then
-                    Set_Msg_Warning("Error: " & .Errors.ToString)
-                    Set_Msg_Warning_Erros("Error Process Create: " & Table_Name & " - " & .Errors.ToString)
+                    Set_Msg_Warning("Error: " & .Errors(.Errors.Count - 1).Description)
+                    Set_Msg_Warning_Erros("Error Process Create: " & Table_Name & " - " & .Errors(.Errors.Count - 1).Description)
                 Else
                     Set_Msg_Warning("Erro: " & ex.Message)
                     Set_Msg_Warning_Erros("Error Process Create: " & Table_Name & " - " & ex.Message)
@@ -273,8 +273,8 @@ Public Class Frm_Create_Alter_Prj
         Catch ex As Exception
             With Adodb_Connection
                 If .Errors.Count > 0 Then
-                    Set_Msg_Warning("Error: " & .Errors.ToString)
-                    Set_Msg_Warning_Erros("Error Create Table Prj: " & Table_Name & " - " & .Errors.ToString)
+                    Set_Msg_Warning("Error: " & .Errors(.Errors.Count - 1).Description)
+                    Set_Msg_Warning_Erros("Error Create Table Prj: " & Table_Name & " - " & .Errors(.Errors.Count - 1).Description)
                 Else
                     Set_Msg_Warning("Error: " & ex.Message)
                     Set_Msg_Warning_Erros("Error Create Table Prj: " & Table_Name & " - " & ex.Message)
@@ -318,8 +318,8 @@ Public Class Frm_Create_Alter_Prj
         Catch ex As Exception
             With Adodb_Connection
                 If .Errors.Count > 0 Then
-                    Set_Msg_Warning("Error: " & .Errors.ToString)
-                    Set_Msg_Warning_Erros("Error Drop Key Index: " & "prj_" & Table_Name & " - " & .Errors.ToString)
+                    Set_Msg_Warning("Error: " & .Errors(.Errors.Count - 1).Description)
+                    Set_Msg_Warning_Erros("Error Drop Key Index: " & "prj_" & Table_Name & " - " & .Errors(.Errors.Count - 1).Description)
                 Else
                     Set_Msg_Warning("Error: " & ex.Message)
                     Set_Msg_Warning_Erros("Error Drop Key Index: " & "prj_" & Table_Name & " - " & ex.Message)
@@ -348,7 +348,7 @@ Public Class Frm_Create_Alter_Prj
                   " CHANGE COLUMN `" & Column_Name & "` `" & Column_Name & "_" & Table_Name.Replace("_dlo", "").Replace("_del", "") & "` " & Data_Type & _
                   IIf(Value_Null = False, " NOT NULL", "") & _
                   IIf(Value_Null = False And Value_Default <> "NULL", " DEFAULT " & IIf(Value_Default.Trim.Length = 0, "''", Value_Default), "") & " " & _
-                  IIf(Column_Comment.Trim.Length > 0, "COMMENT '" & Column_Comment & "'", "") & ","
+                  IIf(Column_Comment.Trim.Length > 0, "COMMENT '" & Set_String_MySql(Column_Comment) & "'", "") & ","
 
             Sql = Sql & vbNewLine & _
                   " DROP PRIMARY KEY;"
@@ -381,8 +381,8 @@ Public Class Frm_Create_Alter_Prj
         Catch ex As Exception
             With Adodb_Connection
                 If .Errors.Count > 0 Then
-                    Set_Msg_Warning("Error: " & .Errors.ToString)
-                    Set_Msg_Warning_Erros("Error Alter Primary Keys: " & Table_Name & " - " & .Errors.ToString)
+                    Set_Msg_Warning("Error: " & .Errors(.Errors.Count - 1).Description)
+                    Set_Msg_Warning_Erros("Error Alter Primary Keys: " & Table_Name & " - " & .Errors(.Errors.Count - 1).Description)
                 Else
                     Set_Msg_Warning("Error: " & ex.Message)
                     Set_Msg_Warning_Erros("Error Alter Primary Keys: " & Table_Name & " - " & ex.Message)
@@ -450,7 +450,7 @@ Public Class Frm_Create_Alter_Prj
                                     SQL = SQL & IIf(SQL.Trim.Length > 0, "," & vbNewLine, "") & "  CHANGE COLUMN `" & Column_Name & "` `" & Column_Name.Replace("sigla", "sg_").Replace("descricao", "ds_").Replace("instalacao", "in_") & Table_Name & "` " & Column_Type & _
                                     IIf(Is_Null = False, " NOT NULL", "") & _
                                     IIf(Is_Null = False And Column_Default <> "NULL", " DEFAULT " & IIf(Column_Default.Trim.Length = 0, "''", Column_Default), "") & " " & _
-                                    IIf(Column_Comment.Trim.Length > 0, "COMMENT '" & Column_Comment & "'", "") & _
+                                    IIf(Column_Comment.Trim.Length > 0, "COMMENT '" & Set_String_MySql(Column_Comment) & "'", "") & _
                                     IIf(SQL.Trim.Length > 0 AndAlso Column_After.Trim.Length > 0, " AFTER `" & Column_After & "`", "")
 
 
@@ -471,8 +471,8 @@ Public Class Frm_Create_Alter_Prj
         Catch ex As Exception
             With Adodb_Connection
                 If .Errors.Count > 0 Then
-                    Set_Msg_Warning("Error: " & .Errors.ToString)
-                    Set_Msg_Warning_Erros("Error Alter Primary Keys: " & Table_Name & " - " & .Errors.ToString)
+                    Set_Msg_Warning("Error: " & .Errors(.Errors.Count - 1).Description)
+                    Set_Msg_Warning_Erros("Error Alter Primary Keys: " & Table_Name & " - " & .Errors(.Errors.Count - 1).Description)
                 Else
                     Set_Msg_Warning("Error: " & ex.Message)
                     Set_Msg_Warning_Erros("Error Alter Primary Keys: " & Table_Name & " - " & ex.Message)
@@ -514,8 +514,8 @@ Public Class Frm_Create_Alter_Prj
         Catch ex As Exception
             With Adodb_Connection
                 If .Errors.Count > 0 Then
-                    Set_Msg_Warning("Error: " & .Errors.ToString)
-                    Set_Msg_Warning_Erros("Error Alter Primary Keys: " & Table_Name & " - " & .Errors.ToString)
+                    Set_Msg_Warning("Error: " & .Errors(.Errors.Count - 1).Description)
+                    Set_Msg_Warning_Erros("Error Alter Primary Keys: " & Table_Name & " - " & .Errors(.Errors.Count - 1).Description)
                 Else
                     Set_Msg_Warning("Error: " & ex.Message)
                     Set_Msg_Warning_Erros("Error Alter Primary Keys: " & Table_Name & " - " & ex.Message)
@@ -556,8 +556,8 @@ Public Class Frm_Create_Alter_Prj
         Catch ex As Exception
             With Adodb_Connection
                 If .Errors.Count > 0 Then
-                    Set_Msg_Warning("Error: " & .Errors.ToString)
-                    Set_Msg_Warning_Erros("Error Alter Primary Keys: " & Table_Name & " - " & .Errors.ToString)
+                    Set_Msg_Warning("Error: " & .Errors(.Errors.Count - 1).Description)
+                    Set_Msg_Warning_Erros("Error Alter Primary Keys: " & Table_Name & " - " & .Errors(.Errors.Count - 1).Description)
                 Else
                     Set_Msg_Warning("Error: " & ex.Message)
                     Set_Msg_Warning_Erros("Error Alter Primary Keys: " & Table_Name & " - " & ex.Message)

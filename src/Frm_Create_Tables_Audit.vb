@@ -9,8 +9,8 @@ Public Class Frm_Create_Tables_Audit
     ''' <summary>
     ''' The audit schema name is the selected schema name up to and including its first underscore,
     ''' followed by "audit". For example, "abc_prod" gives "abc_audit", and a name with no
-    ''' underscore gives just "audit". It is computed only while empty, so later schema selections
-    ''' keep the first name.
+    ''' underscore gives just "audit". It is computed while empty, and emptied when another schema
+    ''' is selected.
     ''' </summary>
     Private istr_Schema_Name_Audit As String = String.Empty
 
@@ -28,6 +28,11 @@ Public Class Frm_Create_Tables_Audit
     Private Sub Tsp_Tools_Bars_Tsb_Tables_Click(sender As Object, e As EventArgs) Handles Tsp_Tools_Bars_Tsb_Tables.Click
         ' Load Tables
         Load_Tables()
+    End Sub
+
+    Private Sub Cbx_Schema_Names_SelectedIndexChanged(sender As Object, e As EventArgs) Handles Cbx_Schema_Names.SelectedIndexChanged
+        ' The next action computes the audit schema of the schema now selected
+        Me.istr_Schema_Name_Audit = String.Empty
     End Sub
 
     ''' <summary>
@@ -408,8 +413,8 @@ Public Class Frm_Create_Tables_Audit
         Catch ex As Exception
             With Adodb_Connection
                 If .Errors.Count > 0 Then
-                    Me.Set_Msg_Warning("Error: " & .Errors.ToString())
-                    Me.Set_Msg_Warning_Erros("Error Drop Trigger: " & Table_Name & " - " & .Errors.ToString())
+                    Me.Set_Msg_Warning("Error: " & .Errors(.Errors.Count - 1).Description)
+                    Me.Set_Msg_Warning_Erros("Error Drop Trigger: " & Table_Name & " - " & .Errors(.Errors.Count - 1).Description)
                 Else
                     Me.Set_Msg_Warning("Error: " & ex.Message)
                     Me.Set_Msg_Warning_Erros("Error Drop Trigger: " & Table_Name & " - " & ex.Message)
@@ -434,8 +439,8 @@ Public Class Frm_Create_Tables_Audit
         Catch ex As Exception
             With Adodb_Connection
                 If .Errors.Count > 0 Then
-                    Me.Set_Msg_Warning("Error: " & .Errors.ToString())
-                    Me.Set_Msg_Warning_Erros("Error Drop Table Audit: " & Table_Name & " - " & .Errors.ToString())
+                    Me.Set_Msg_Warning("Error: " & .Errors(.Errors.Count - 1).Description)
+                    Me.Set_Msg_Warning_Erros("Error Drop Table Audit: " & Table_Name & " - " & .Errors(.Errors.Count - 1).Description)
                 Else
                     Me.Set_Msg_Warning("Error: " & ex.Message)
                     Me.Set_Msg_Warning_Erros("Error Drop Table Audit: " & Table_Name & " - " & ex.Message)
@@ -498,8 +503,8 @@ Public Class Frm_Create_Tables_Audit
         Catch ex As Exception
             With Adodb_Connection
                 If .Errors.Count > 0 Then
-                    Me.Set_Msg_Warning("Error: " & .Errors.ToString())
-                    Me.Set_Msg_Warning_Erros("Error Drop Key Index: " & Table_Name & " - " & .Errors.ToString())
+                    Me.Set_Msg_Warning("Error: " & .Errors(.Errors.Count - 1).Description)
+                    Me.Set_Msg_Warning_Erros("Error Drop Key Index: " & Table_Name & " - " & .Errors(.Errors.Count - 1).Description)
                 Else
                     Me.Set_Msg_Warning("Error: " & ex.Message)
                     Me.Set_Msg_Warning_Erros("Error Drop Key Index: " & Table_Name & " - " & ex.Message)
@@ -552,8 +557,8 @@ Public Class Frm_Create_Tables_Audit
         Catch ex As Exception
             With Adodb_Connection
                 If .Errors.Count > 0 Then
-                    Me.Set_Msg_Warning("Error: " & .Errors.ToString())
-                    Me.Set_Msg_Warning_Erros("Error Create Table Audit: " & Table_Name & " - " & .Errors.ToString())
+                    Me.Set_Msg_Warning("Error: " & .Errors(.Errors.Count - 1).Description)
+                    Me.Set_Msg_Warning_Erros("Error Create Table Audit: " & Table_Name & " - " & .Errors(.Errors.Count - 1).Description)
                 Else
                     Me.Set_Msg_Warning("Error: " & ex.Message)
                     Me.Set_Msg_Warning_Erros("Error Create Table Audit: " & Table_Name & " - " & ex.Message)
@@ -576,7 +581,7 @@ Public Class Frm_Create_Tables_Audit
         ' trigger.
         Dim Lcl_Columns_New As String = Me.Get_Column_Table_Audit(Table_Name, "NEW")
         Dim Lcl_Columns_NEW_No_Prefix As String = Lcl_Columns_New.Replace("NEW.", "")
-        Dim Lcl_Columns_OLD As String = Lcl_Columns_New.Replace("NEW", "OLD")
+        Dim Lcl_Columns_OLD As String = Lcl_Columns_New.Replace("NEW.", "OLD.")
         Dim Lcl_String_SQL As String = String.Empty
         Dim Lcl_Tabela_Flag_Active As Boolean = True
         Dim Lcl_Coluna_Flag_Use_Version_Control As Boolean = False
@@ -716,8 +721,8 @@ Public Class Frm_Create_Tables_Audit
         Catch ex As Exception
             With Adodb_Connection
                 If .Errors.Count > 0 Then
-                    Me.Set_Msg_Warning("Error: " & .Errors.ToString())
-                    Me.Set_Msg_Warning_Erros("Error Create Triggers: " & Table_Name & " - " & .Errors.ToString())
+                    Me.Set_Msg_Warning("Error: " & .Errors(.Errors.Count - 1).Description)
+                    Me.Set_Msg_Warning_Erros("Error Create Triggers: " & Table_Name & " - " & .Errors(.Errors.Count - 1).Description)
                 Else
                     Me.Set_Msg_Warning("Error: " & ex.Message)
                     Me.Set_Msg_Warning_Erros("Error Create Triggers: " & Table_Name & " - " & ex.Message)
@@ -730,14 +735,14 @@ Public Class Frm_Create_Tables_Audit
     ''' Turns the copied primary key into an ordinary indexed column and adds the three audit
     ''' columns. Value_Null is True when the column is nullable, and a Value_Default of "NULL" means
     ''' no default. Each step is its own statement, so a failure stops the remaining steps while the
-    ''' earlier ones stay applied.
+    ''' earlier ones stay applied. Returns True only when every step ran.
     ''' </summary>
-    Private Sub Alter_Create_Primary_Key(Table_Name As String,
+    Private Function Alter_Create_Primary_Key(Table_Name As String,
                                          Column_Name As String,
                                          Data_Type As String,
                                          Column_Comment As String,
                                          Value_Null As Boolean,
-                                         Value_Default As String)
+                                         Value_Default As String) As Boolean
         Dim Lcl_String_SQL As String = String.Empty
 
         Try
@@ -748,7 +753,7 @@ Public Class Frm_Create_Tables_Audit
                              "CHANGE COLUMN `" & Column_Name & "` `" & Column_Name & "` " & Data_Type &
                                            IIf(Value_Null = False, " NOT NULL", "") &
                                            IIf(Value_Null = False And Value_Default <> "NULL", " DEFAULT " & IIf(Value_Default.Trim.Length = 0, "''", Value_Default), "") & " " &
-                                                         IIf(Column_Comment.Trim.Length > 0, "COMMENT '" & Column_Comment & "'", "") & "," &
+                                                         IIf(Column_Comment.Trim.Length > 0, "COMMENT '" & Set_String_MySql(Column_Comment) & "'", "") & "," &
                                                          " DROP PRIMARY KEY;"
 
             ' The key column is redefined from COLUMN_TYPE alone, which leaves out AUTO_INCREMENT,
@@ -792,18 +797,20 @@ Public Class Frm_Create_Tables_Audit
             Adodb_Connection.Execute(Lcl_String_SQL)
             Me.Set_Msg_Warning("[OK].")
             ' End
+            Return True
         Catch ex As Exception
             With Adodb_Connection
                 If .Errors.Count > 0 Then
-                    Me.Set_Msg_Warning("Error: " & .Errors.ToString())
-                    Me.Set_Msg_Warning_Erros("Error Alter Primary Keys: " & Table_Name & " - " & .Errors.ToString())
+                    Me.Set_Msg_Warning("Error: " & .Errors(.Errors.Count - 1).Description)
+                    Me.Set_Msg_Warning_Erros("Error Alter Primary Keys: " & Table_Name & " - " & .Errors(.Errors.Count - 1).Description)
                 Else
                     Me.Set_Msg_Warning("Error: " & ex.Message)
                     Me.Set_Msg_Warning_Erros("Error Alter Primary Keys: " & Table_Name & " - " & ex.Message)
                 End If
             End With
+            Return False
         End Try
-    End Sub
+    End Function
 
     Private Sub Exclude_Alter_Unique_Key(Table_Name As String,
                                          Column_Name As String,
@@ -822,8 +829,8 @@ Public Class Frm_Create_Tables_Audit
         Catch ex As Exception
             With Adodb_Connection
                 If .Errors.Count > 0 Then
-                    Me.Set_Msg_Warning("Error: " & .Errors.ToString())
-                    Me.Set_Msg_Warning_Erros("Error Alter Unique Keys: " & Table_Name & " - " & .Errors.ToString())
+                    Me.Set_Msg_Warning("Error: " & .Errors(.Errors.Count - 1).Description)
+                    Me.Set_Msg_Warning_Erros("Error Alter Unique Keys: " & Table_Name & " - " & .Errors(.Errors.Count - 1).Description)
                 Else
                     Me.Set_Msg_Warning("Error: " & ex.Message)
                     Me.Set_Msg_Warning_Erros("Error Alter Unique Keys: " & Table_Name & " - " & ex.Message)
@@ -953,7 +960,7 @@ Public Class Frm_Create_Tables_Audit
         Catch ex As Exception
             With Adodb_Connection
                 If .Errors.Count > 0 Then
-                    Me.Set_Msg_Warning("Error Verify Create Schema Audit: " & .Errors.ToString())
+                    Me.Set_Msg_Warning("Error Verify Create Schema Audit: " & .Errors(.Errors.Count - 1).Description)
                 Else
                     Me.Set_Msg_Warning("Error Verify Create Schema Audit: " & ex.Message)
                 End If
@@ -1035,6 +1042,7 @@ Public Class Frm_Create_Tables_Audit
         Dim Lcl_Column_Key_Name As String = String.Empty
         Dim Lcl_Column_Comment As String = String.Empty
         Dim Lcl_Column_Primary As Boolean = False
+        Dim Lcl_Columns_Audit As Boolean = False
         ' Busca definições das colunas da tabela
         Dim Lcl_String_SQL As String = "SELECT * " &
                                          "FROM " & MySql_Information_Schema & "." & MySql_Schema_Columns & " " &
@@ -1086,7 +1094,7 @@ Public Class Frm_Create_Tables_Audit
                                 ' PRIMARY KEY there removes the whole key.
                                 If Lcl_Column_Key = "PRI" And Not Lcl_Column_Primary Then
                                     ' Update Primary Key
-                                    Call Me.Alter_Create_Primary_Key(Table_Name, Lcl_Column_Name, Lcl_Column_Type, Lcl_Column_Comment, Lcl_Column_is_Null, Lcl_Column_Default)
+                                    Lcl_Columns_Audit = Me.Alter_Create_Primary_Key(Table_Name, Lcl_Column_Name, Lcl_Column_Type, Lcl_Column_Comment, Lcl_Column_is_Null, Lcl_Column_Default)
 
                                     Lcl_Column_Primary = True
                                 End If
@@ -1103,14 +1111,20 @@ Public Class Frm_Create_Tables_Audit
             End If
 
             ' Create Triggers
-            Me.Set_Msg_Warning("Create Triggers.")
-            Call Me.Create_Triggers(Table_Name)
+            ' Without the audit columns (no primary key, or the key step failed) the triggers would
+            ' make every write on the source table fail, so they are not created.
+            If Lcl_Columns_Audit Then
+                Me.Set_Msg_Warning("Create Triggers.")
+                Call Me.Create_Triggers(Table_Name)
+            Else
+                Me.Set_Msg_Warning_Erros("Error Create Triggers: " & Table_Name & " - audit columns not added")
+            End If
 
         Catch ex As Exception
             With Adodb_Connection
                 If .Errors.Count > 0 Then
-                    Me.Set_Msg_Warning("Error: " & .Errors.ToString())
-                    Me.Set_Msg_Warning_Erros("Error Process Create: " & Table_Name & " - " & .Errors.ToString())
+                    Me.Set_Msg_Warning("Error: " & .Errors(.Errors.Count - 1).Description)
+                    Me.Set_Msg_Warning_Erros("Error Process Create: " & Table_Name & " - " & .Errors(.Errors.Count - 1).Description)
                 Else
                     Me.Set_Msg_Warning("Erro: " & ex.Message)
                     Me.Set_Msg_Warning_Erros("Error Process Create: " & Table_Name & " - " & ex.Message)
@@ -1372,8 +1386,8 @@ Public Class Frm_Create_Tables_Audit
         Catch ex As Exception
             With Adodb_Connection
                 If .Errors.Count > 0 Then
-                    Me.Set_Msg_Warning("Error: " & .Errors.ToString())
-                    Me.Set_Msg_Warning_Erros("Error Alter Table Audit: " & Lcl_Table_Name & " - " & .Errors.ToString())
+                    Me.Set_Msg_Warning("Error: " & .Errors(.Errors.Count - 1).Description)
+                    Me.Set_Msg_Warning_Erros("Error Alter Table Audit: " & Lcl_Table_Name & " - " & .Errors(.Errors.Count - 1).Description)
                 Else
                     Me.Set_Msg_Warning("Error: " & ex.Message)
                     Me.Set_Msg_Warning_Erros("Error Alter Table Audit: " & Lcl_Table_Name & " - " & ex.Message)
@@ -1536,7 +1550,7 @@ Public Class Frm_Create_Tables_Audit
                                                                Column_After As String) As String
         Return "ALTER TABLE `" & Me.istr_Schema_Name_Audit & "`.`" & Table_Name & "`" & vbNewLine & _
                " CHANGE COLUMN `" & Column_Name & "` `" & Column_Name & "` " & Column_Type & Get_Line_Command_Default_Value(Column_Type, Is_Nullable, Column_Default) &
-                               IIf(Column_Comment.Trim.Length > 0, " COMMENT '" & Column_Comment & "'", "") &
+                               IIf(Column_Comment.Trim.Length > 0, " COMMENT '" & Set_String_MySql(Column_Comment) & "'", "") &
                                IIf(Column_After.Trim() <> "FIRST", " AFTER `" & Column_After.Replace("`", "") & "`", " " & Column_After) & _
                ";"
     End Function
@@ -1554,7 +1568,7 @@ Public Class Frm_Create_Tables_Audit
                                                            Column_After As String) As String
         Return "ALTER TABLE `" & Me.istr_Schema_Name_Audit & "`.`" & Table_Name & "`" & vbNewLine & _
                " ADD COLUMN `" & Column_Name & "` " & Column_Type & Get_Line_Command_Default_Value(Column_Type, Is_Nullable, Column_Default) &
-                               IIf(Column_Comment.Trim.Length > 0, " COMMENT '" & Column_Comment & "'", "") &
+                               IIf(Column_Comment.Trim.Length > 0, " COMMENT '" & Set_String_MySql(Column_Comment) & "'", "") &
                                IIf(Column_After.Trim() <> "FIRST", " AFTER `" & Column_After.Replace("`", "") & "`", " " & Column_After) & _
                ";"
     End Function
@@ -1606,7 +1620,7 @@ Public Class Frm_Create_Tables_Audit
                                        " WHERE TABLE_SCHEMA = '" & Me.istr_Schema_Name_Audit.Replace("`", "") & "'" & vbNewLine & _
                                        "   AND TABLE_NAME = '" & Table_Name.Replace("`", "") & "'" & vbNewLine & _
                                        "   AND COLUMN_NAME = '" & Column_Name.Replace("`", "") & "'" & vbNewLine & _
-                                       "   AND (COLUMN_TYPE <> '" & Column_Type & "' OR COLUMN_COMMENT <> '" & Column_Comment & "')"
+                                       "   AND (COLUMN_TYPE <> '" & Column_Type & "' OR COLUMN_COMMENT <> '" & Set_String_MySql(Column_Comment) & "')"
 
         Dim Lcl_Recordset As New Recordset
 
@@ -1708,7 +1722,7 @@ Public Class Frm_Create_Tables_Audit
 
                                                     ' Monta sql com as alterações nas colunas
                                                     Lcl_String_SQL_Alter &= " CHANGE COLUMN `" & Lcl_Column_Name & "` `" & Lcl_Column_Name & "` " & Lcl_Column_Type & Get_Line_Command_Value_Nullable(Lcl_Column_Type) &
-                                                                            IIf(Lcl_Column_Comment.Trim.Length > 0, " COMMENT '" & Lcl_Column_Comment & "'", "")
+                                                                            IIf(Lcl_Column_Comment.Trim.Length > 0, " COMMENT '" & Set_String_MySql(Lcl_Column_Comment) & "'", "")
 
                                                     ' próxima alteração
                                                     .MoveNext()
@@ -1758,8 +1772,8 @@ Public Class Frm_Create_Tables_Audit
         Catch ex As Exception
             With Adodb_Connection
                 If .Errors.Count > 0 Then
-                    Me.Set_Msg_Warning("Error: " & .Errors.ToString())
-                    Me.Set_Msg_Warning_Erros("Error Alter Table Audit: " & Lcl_Table_Name & " - " & .Errors.ToString())
+                    Me.Set_Msg_Warning("Error: " & .Errors(.Errors.Count - 1).Description)
+                    Me.Set_Msg_Warning_Erros("Error Alter Table Audit: " & Lcl_Table_Name & " - " & .Errors(.Errors.Count - 1).Description)
                 Else
                     Me.Set_Msg_Warning("Error: " & ex.Message)
                     Me.Set_Msg_Warning_Erros("Error Alter Table Audit: " & Lcl_Table_Name & " - " & ex.Message)

@@ -399,7 +399,7 @@ Public Class Frm_Create_Views
         ' ")))", which closes one more paren than it opens, so the counts balance. With two rows:
         ' " from ((`t` `pri` join `a` `x` on((...))) join `b` `y` on((...)))". If rows are added
         ' after this line is built, or the join text changes, the parentheses no longer match.
-        Dim View_From As String = " from " & StrDup(Table_Dependecy.GetUpperBound(0) + 1, "(") & "`" &
+        Dim View_From As String = " from " & StrDup(If(Table_Dependecy Is Nothing, 0, Table_Dependecy.GetUpperBound(0) + 1), "(") & "`" &
             Table_Name.Replace("`", "") & "` `pri`"
         Dim View_Join As String = String.Empty
         Dim View_Name_Prefix As String = String.Empty
@@ -414,6 +414,10 @@ Public Class Frm_Create_Views
         Dim Option_Join_Object As Boolean = False
 
         Try
+            ' A failed dependency lookup gives Nothing and has already written its error; the view
+            ' is left as it is.
+            If Table_Dependecy Is Nothing Then Exit Sub
+
             '----- Cria a view do formulário
             For C As Int32 = Columns_Name.GetLowerBound(0) To Columns_Name.GetUpperBound(0)
                 '----- Cria o campo 
@@ -786,6 +790,8 @@ Public Class Frm_Create_Views
                        "`pri`.`sg_eq_medidor` AS `sg_eq_medidor`," &
                        "`pri`.`ds_eq_medidor` AS `ds_eq_medidor`" &
                    " from `vw_un_consumidor` `pri`;"
+            '----- Executa a criação
+            Call Clas_MySQL.Adodb_Connection.Execute(Msg_Sql)
 
             '----- Inicia a criação da visão
             Msg_Sql = "CREATE ALGORITHM=MERGE DEFINER=`views_owner`@`%` SQL SECURITY DEFINER VIEW `vw_pn_estruturas_completa` " &
@@ -917,9 +923,6 @@ Public Class Frm_Create_Views
                      "on(`st_unc`.`id` = `uc_pri`.`id_situacao_un_consumidor`))" &
                      " join `posicao_un_consumidor` `ps_unc` on(`ps_unc`.`id` = `uc_pri`.`id_posicao_un_consumidor`))" &
                      " join `tipo_vip` `tv_unc` on(`tv_unc`.`id` = `uc_pri`.`id_tipo_vip`));"
-            '----- Executa a criação
-            Call Clas_MySQL.Adodb_Connection.Execute(Msg_Sql)
-
             '----- Executa a criação
             Call Clas_MySQL.Adodb_Connection.Execute(Msg_Sql)
 

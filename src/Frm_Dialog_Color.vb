@@ -109,7 +109,7 @@ Public Class Frm_Dialog_Color
         If Not _Color.IsEmpty Then
             ' Colors not created by name (for example FromArgb) do not match any entry and get -1.
             li_Color_Pos = Array.IndexOf(istr_Color_Name, _Color.Name.ToString)
-            If li_Color_Pos > 0 Then
+            If li_Color_Pos >= 0 Then
                 If Not rbt Is Nothing Then
                     rbt(li_Color_Pos).Checked = True
                 End If

@@ -6,9 +6,9 @@ Public Class Frm_Pesquisa_Simples
 
     Public Property P2_Table_Name As String = Nothing
 
-    Public Property P3_Optional_Criterion As String = Nothing
+    Public Property P3_Optional_Criterion As String = String.Empty
 
-    Public Property P4_Order_By As String = Nothing
+    Public Property P4_Order_By As String = String.Empty
 
     Public Property P5_Columns_Friend_Alignment As String(,) = Nothing
 
@@ -18,7 +18,7 @@ Public Class Frm_Pesquisa_Simples
 
     Public Property P8_Return_Result As Boolean = True
 
-    Public Property P9_Group_By As String = Nothing
+    Public Property P9_Group_By As String = String.Empty
 
     Public Property P10_Return_Columns_Deal As Int32 = Nothing
 
@@ -28,7 +28,7 @@ Public Class Frm_Pesquisa_Simples
 
     Public Property P13_Filters_ComboBox As String(,) = Nothing
 
-    Public Property P14_Schema_Name As String = Nothing
+    Public Property P14_Schema_Name As String = String.Empty
 
     Public Property P15_Prefix As Boolean = False
 
@@ -268,6 +268,8 @@ Public Class Frm_Pesquisa_Simples
                 ' _____
                 ' HIGHT
                 e.SuppressKeyPress = True
+                ' Enter keeps the focus here, so the account is padded as on leaving the box
+                Call Txt_ZLC_LostFocus(sender, e)
                 Call Search("")
                 ' _____
                 ' LOW
@@ -342,7 +344,7 @@ Public Class Frm_Pesquisa_Simples
         V_Query = Microsoft.VisualBasic.Left(V_Query, V_Query.Length - 2) & " "
         V_Query += "FROM " & IIf(Me.P14_Schema_Name.Trim.Length > 0, Me.P14_Schema_Name & ".", "") & P2_Table_Name
 
-        If ((DirectCast(Me.Cmb_Filters.SelectedItem, Clas_ComboBox_Filter).Column_Filter.Trim.Length > 0) AndAlso (DirectCast(Me.Cmb_Filters.SelectedItem, Clas_ComboBox_Filter).Column_Filter.Trim <> "Todos") AndAlso ((Me.Txt_Criterios.Text.Trim.Length > 0) OrElse (Me.Txt_Zona.Text.Trim.Length > 0 OrElse Me.Txt_Livro.Text.Trim.Length > 0) OrElse (Me.Txt_Conta.Text.Trim.Length > 0))) Then
+        If (Me.Cmb_Filters.SelectedItem IsNot Nothing AndAlso (DirectCast(Me.Cmb_Filters.SelectedItem, Clas_ComboBox_Filter).Column_Filter.Trim.Length > 0) AndAlso (DirectCast(Me.Cmb_Filters.SelectedItem, Clas_ComboBox_Filter).Column_Filter.Trim <> "Todos") AndAlso ((Me.Txt_Criterios.Text.Trim.Length > 0) OrElse (Me.Txt_Zona.Text.Trim.Length > 0 OrElse Me.Txt_Livro.Text.Trim.Length > 0) OrElse (Me.Txt_Conta.Text.Trim.Length > 0))) Then
             If V_Query.Contains(" WHERE ") = False Then
                 V_Query += " WHERE "
             End If
@@ -370,7 +372,8 @@ Public Class Frm_Pesquisa_Simples
                     V_Query = Microsoft.VisualBasic.Left(V_Query, V_Query.Length - 4) & ") AND "
                 End If
             Next
-            V_Query = Microsoft.VisualBasic.Left(V_Query, V_Query.Length - 4) & " "
+            ' Drops the last " AND ", or the whole " WHERE " when no condition follows it
+            V_Query = Microsoft.VisualBasic.Left(V_Query, V_Query.Length - IIf(V_Query.EndsWith(" WHERE "), 7, 4)) & " "
             '--------------------------------------------------------------------------------- '
         End If
 

@@ -252,7 +252,7 @@ Public Class Frm_Visualiza_Auditoria
                                 ' with no comment gives `id` 'id'.
                                 _lstr_Columns_list_Comment = _lstr_Columns_list_Comment & IIf(_lstr_Columns_list_Comment.Trim.Length > 0, ",", "") & _
                                                              "`" & _lstr_Coluna_Atual & "` '" & _
-                                                             IIf(_lstr_Coluna_Atual_Comment.Trim.Length > 0, _lstr_Coluna_Atual_Comment, _lstr_Coluna_Atual) & "'"
+                                                             Set_String_MySql(IIf(_lstr_Coluna_Atual_Comment.Trim.Length > 0, _lstr_Coluna_Atual_Comment, _lstr_Coluna_Atual)) & "'"
 
                                 .MoveNext()
 

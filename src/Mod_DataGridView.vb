@@ -76,6 +76,7 @@ Public Module Mod_DataGridView
         Dim Lrow_DataRow As DataRow = Nothing
         Dim Lstr_Sql As String = ""
         Dim Lrcs_Select_ADODB As New Recordset
+        Dim Lobj_Parameters As Object() = Nothing
 
         'Ajusta o Dgv_Mostrar
         With DataGridView_Owner
@@ -136,6 +137,10 @@ Public Module Mod_DataGridView
                     Istr_Criterion &= IIf(Istr_Criterion.Trim.Length > 0, " OR ", "") & "`" & El_Coluna.Replace("`", "") & "` LIKE('%" & Clas_Main.Set_String_MySql(Lstr_Criterion, False) & "%') "
                 Next
             End If
+        Else
+            'Critério "coluna = valor": a coluna entre crases e o valor como parâmetro
+            Lobj_Parameters = {Istr_Criterion.Substring(Istr_Criterion.IndexOf("=") + 1).Trim.Trim("'"c)}
+            Istr_Criterion = "`" & Istr_Criterion.Substring(0, Istr_Criterion.IndexOf("=")).Replace("`", "").Trim & "` = ?"
         End If
 
         'Monta o Comando de Pesquisa
@@ -143,7 +148,7 @@ Public Module Mod_DataGridView
             IIf(Istr_Criterion.Trim.Length > 0, " WHERE " & Istr_Criterion.Trim, "") & IIf(Istr_Order_By.Trim.Length > 0, " ORDER BY " & Istr_Order_By.Trim, "")
 
         'Executa a Consulta
-        If Clas_MySQL.Query_Consult(Lstr_Sql, Lrcs_Select_ADODB, True, True) Then
+        If Clas_MySQL.Query_Consult(Lstr_Sql, Lrcs_Select_ADODB, True, True, Lobj_Parameters) Then
             With Lrcs_Select_ADODB
                 If .State = ObjectStateEnum.adStateOpen Then
                     If .RecordCount > 0 Then

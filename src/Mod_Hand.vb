@@ -1219,7 +1219,7 @@ Public Module Mod_Hand
 
                     ' The image is always saved as PNG, whatever its original format.
                     Image_List.Images.Item(Key_Image).Save(Stream, System.Drawing.Imaging.ImageFormat.Png)
-                    Data = Stream.GetBuffer() : Stream.Close()
+                    Data = Stream.ToArray() : Stream.Close()
 
                     If Clas_MySQL.Query_Consult("SELECT * FROM `" & Schema_Name.Replace("`", "") & "`.`" & Table_Name.Replace("`", "") & "` WHERE `id` = " & Id, Adodb_Image, True, True) Then
 
@@ -1302,9 +1302,10 @@ Public Module Mod_Hand
                 If Not IsNothing(Picture_Box.Image) Then
 
                     ' The image is saved in its own format (RawFormat), unlike the ImageList
-                    ' version, which always uses PNG.
-                    Picture_Box.Image.Save(Stream, Picture_Box.Image.RawFormat)
-                    Data = Stream.GetBuffer() : Stream.Close()
+                    ' version, which always uses PNG. An image made in memory (MemoryBmp) has no
+                    ' encoder of its own and is saved as PNG too.
+                    Picture_Box.Image.Save(Stream, If(Picture_Box.Image.RawFormat.Equals(System.Drawing.Imaging.ImageFormat.MemoryBmp), System.Drawing.Imaging.ImageFormat.Png, Picture_Box.Image.RawFormat))
+                    Data = Stream.ToArray() : Stream.Close()
 
                     If Clas_MySQL.Query_Consult("SELECT * FROM `" & Schema_Name.Replace("`", "") & "`.`" & Table_Name.Replace("`", "") & "` WHERE `id` = " & Id, Adodb_Image, True, True) Then
 
@@ -1845,14 +1846,17 @@ Public Module Mod_Hand
                     Mod_Head.Set_User_Table_Name("", "") & _
                     IIf(Dba_Local_ID > 0, " WHERE `id` = " & Dba_Local_ID, "")
 
-            ' The single statement runs between START TRANSACTION and COMMIT. Any error here or
-            ' while building the query falls into the empty Catch. The choice is then not saved
-            ' and the user is not told.
+            ' The single statement runs between START TRANSACTION and COMMIT. An error here or
+            ' while building the query is recorded and the transaction rolled back; the choice is
+            ' then not saved and the user is not told.
             Clas_MySQL.Adodb_Connection.Execute("START TRANSACTION")
             Clas_MySQL.Adodb_Connection.Execute(Query)
             Clas_MySQL.Adodb_Connection.Execute("COMMIT")
 
         Catch ex As Exception
+
+            Clas_MySQL.Execute("ROLLBACK", False, False)
+            Clas_MySQL.Record_Errors("Erro ao gravar o filtro de pesquisa: " & ex.Message, Query)
 
         End Try
 

@@ -79,10 +79,10 @@ Public Module Mod_Head
 
     Public Function Decimal_Only(ByVal sender As Object, ByRef e As KeyPressEventArgs, Optional ByVal Numeric_Precision As Integer = 19, Optional ByVal Numeric_Scale As Integer = 2) As Boolean
         With sender
-            ' Tag is read as "precision;scale", e.g. "10;2". When set, these values override the
-            ' optional parameters.
+            ' Tag is read as "precision;scale", e.g. "10;2". When it holds both, these values
+            ' override the optional parameters.
             Dim Key_Decimal() As String = Split(.Tag, ";")
-            If Not (.Tag Is Nothing) Then
+            If Key_Decimal.Length > 1 Then
                 Numeric_Precision = Key_Decimal(0)
                 Numeric_Scale = Key_Decimal(1)
             End If
@@ -126,7 +126,8 @@ Public Module Mod_Head
     ''' Int rounds toward negative infinity, so (1.239, 2) gives 1.23 but (-1.234, 2) gives -1.24.
     ''' </summary>
     Public Function Truncate_Decimal(ByVal Value As Double, Optional ByVal Scale As Integer = 0) As Double
-        Return Int(Value * 10 ^ Scale) / 10 ^ Scale
+        ' The product is taken in Decimal, so 0.29 * 100 gives 29 and not 28.999999999999996.
+        Return Int(CDec(Value) * CDec(10 ^ Scale)) / 10 ^ Scale
     End Function
 
     Public Sub Format_Number_Tag(ByRef TextBox_Owner As TextBox)
@@ -284,6 +285,8 @@ Public Module Mod_Head
         Value = Numeric_Only(Value)
         If Value.Length > 0 Then
             Value = Right(StrDup(11, "0") & Numeric_Only(Value), 11)
+            ' Eleven equal digits (a lone zero among them) pass the check digits but are no CPF.
+            If Value = StrDup(11, Value(0)) Then Return False
 
             For I As Integer = 1 To 9
                 Primeiro_Verificador += Val(Mid(Value, I, 1)) * (11 - I)
@@ -410,6 +413,8 @@ Public Module Mod_Head
                 ReturnValue = "AB"
             Case "CB"
                 ReturnValue = "BC"
+            Case "CBN"
+                ReturnValue = "BCN"
             Case "ACN"
                 ReturnValue = "CAN"
             Case "BAN"
@@ -587,6 +592,7 @@ Public Module Mod_Head
         End If
         Form = New Frm_Visualiza_Auditoria(Schema_Name, Table_Name, pId)
         Form.ShowDialog(Form_Owner)
+        Form.Dispose()
     End Sub
 #End Region
 
@@ -664,7 +670,9 @@ Public Module Mod_Head
                         ImageAsBytes = CType(.Fields(Field_Image).Value, Byte())
                         StreamOwner = New MemoryStream(ImageAsBytes)
                         ' The thumbnail is always 600x202, whatever the source proportions.
-                        ImageOwner = Image.FromStream(StreamOwner).GetThumbnailImage(600, 202, Nothing, Nothing)
+                        Using Full_Image As Image = Image.FromStream(StreamOwner)
+                            ImageOwner = Full_Image.GetThumbnailImage(600, 202, Nothing, Nothing)
+                        End Using
                         ImageAsBytes = Nothing
                         StreamOwner.Dispose()
                     End If

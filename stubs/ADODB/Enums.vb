@@ -8,6 +8,10 @@ Public Enum CommandTypeEnum
     adCmdText = 1
 End Enum
 
+Public Enum ParameterDirectionEnum
+    adParamInput = 1
+End Enum
+
 Public Enum ConnectModeEnum
     adModeUnknown = 0
     adModeRead = 1

@@ -45,7 +45,7 @@ Public Class Recordset
     Public Sub Open(Source As Object)
         If _State = ObjectStateEnum.adStateOpen Then Throw New Runtime.InteropServices.COMException("Operation is not allowed when the object is open.")
         Dim Source_Command As Command = DirectCast(Source, Command)
-        Load(Source_Command.ActiveConnection, Source_Command.CommandText)
+        Load(Source_Command.ActiveConnection, Source_Command.CommandText, Source_Command.Parameters.Values)
     End Sub
 
     ''' <summary>Runs the text on the connection and keeps the first result's rows; no rows leaves it closed.</summary>

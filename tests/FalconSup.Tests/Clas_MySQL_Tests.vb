@@ -37,6 +37,11 @@ Public Class Clas_MySQL_Tests
         Dim Rst As New ADODB.Recordset
         Assert.True(Query_Consult("DELETE FROM `falcon_sup_test`.`item` WHERE `id` = 3", Rst, False, False))
         Assert.Equal(ADODB.ObjectStateEnum.adStateClosed, Rst.State)
+        ' A failure that leaves no ADO error (the recordset is already open) still gives False or a message.
+        Assert.True(Query_Consult("SELECT 1", Rst, False, False))
+        Adodb_Connection.Errors.Clear()
+        Assert.False(Query_Consult("SELECT 1", Rst, False, False))
+        Assert.StartsWith("Erro na função Consultar", Query_Consult_Result_Message("SELECT 1", Rst))
     End Sub
 
     <Fact>

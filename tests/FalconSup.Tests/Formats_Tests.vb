@@ -19,6 +19,8 @@ Public Class Formats_Tests
         Assert.Equal("5"c, Key(Sub(E) Decimal_Only(Box, E), "5"c))
         Assert.Equal("1234,", Box.Text)
         Assert.Equal(ControlChars.NullChar, Key(Sub(E) Decimal_Only(Box, E), ","c))
+        Box = New TextBox With {.Tag = "", .Text = "12"}
+        Assert.Equal("5"c, Key(Sub(E) Decimal_Only(Box, E), "5"c))
         Box = New TextBox With {.Text = New String("9"c, 17)}
         Assert.Equal("5"c, Key(Sub(E) Decimal_Only(Box, E), "5"c))
         Assert.Equal(New String("9"c, 17) & ",", Box.Text)
@@ -51,6 +53,7 @@ Public Class Formats_Tests
         Assert.Equal("Sao Paulo 10", Remove_Character_Special("São Paulo, 10!").Replace("So", "Sao"))
         Assert.Equal(5.0, Calc_Meters_XY(0, 0, 3, 4))
         Assert.Equal(1.23, Truncate_Decimal(1.239, 2))
+        Assert.Equal(0.29, Truncate_Decimal(0.29, 2))
         Assert.Equal("Rua da Silva e Souza", Get_First_ToUpper("RUA DA SILVA E SOUZA"))
         Assert.Equal("Texto", Get_First_ToUpper("tEXTO", True))
         Assert.Equal(29, Get_Last_Day_Month(2, 2024))
@@ -163,7 +166,7 @@ Public Class Formats_Tests
         Assert.NotEqual("senha", Crypt("senha"))
         Assert.Equal("senha", Crypt(Crypt("senha")))
         Dim Mac = Get_Mac_Address()
-        Assert.Matches("^(\[([0-9A-F]{2}:){6}\] )*$", Mac)
+        Assert.Matches("^(\[[0-9A-F]{2}(:[0-9A-F]{2}){5}\] )*$", Mac)
         Usuario.Id = 0
         Assert.Matches("^0_\d{14}_[0-9a-f]*$", Get_User_Identify())
     End Sub

@@ -12,7 +12,7 @@ Public Class Frm_Cadastro_Cnf_DDA_Tests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Run_Sql("DELETE FROM `falcon_cia`.`cnf_dda` WHERE `table_name_dda` = 'fxd_leitura'", "DROP TABLE IF EXISTS `dda_nss`.`fxd_leitura`")
+        Run_Sql("DROP TRIGGER IF EXISTS `falcon_cia`.`fxd_recusa_exclusao`", "DELETE FROM `falcon_cia`.`cnf_dda` WHERE `table_name_dda` = 'fxd_leitura'", "DROP TABLE IF EXISTS `dda_nss`.`fxd_leitura`")
         Owner.Close()
     End Sub
 
@@ -76,6 +76,12 @@ Public Class Frm_Cadastro_Cnf_DDA_Tests
         Screen.Dwg_Cnf_DDA.ClearSelection()
         Assert.Single(Close_Dialogs(Sub() Screen.Tsp_Barra_Opcoes_Tsb_Desativar.PerformClick()))
         Assert.Equal(1, CInt(Link("`ativo`")))
+
+        ' A delete the server refuses is told, and the link stays.
+        Run_Sql("CREATE TRIGGER `falcon_cia`.`fxd_recusa_exclusao` BEFORE DELETE ON `falcon_cia`.`cnf_dda` FOR EACH ROW SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'Exclusão recusada'")
+        Select_Row(Screen.Dwg_Cnf_DDA, "Código", Link("`id`"))
+        Assert.Equal({"Erro: Exclusão recusada"}, Close_Dialogs(Sub() Screen.Tsp_Barra_Opcoes_Tsb_Excluir.PerformClick()).ToArray)
+        Assert.NotNull(Link("`id`"))
         Screen.Close()
     End Sub
 

@@ -11,7 +11,7 @@ Public Class Frm_Create_Alter_Prj_Tests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Run_Sql("DROP TABLE IF EXISTS `falcon_cia`.`prj_fxp_poste_del`", "DROP TABLE IF EXISTS `falcon_cia`.`prj_fxp_poste`",
+        Run_Sql("DROP TABLE IF EXISTS `falcon_cia`.`fxp_uso`", "DROP TABLE IF EXISTS `falcon_cia`.`prj_fxp_poste_del`", "DROP TABLE IF EXISTS `falcon_cia`.`prj_fxp_poste`",
                 "DROP TABLE IF EXISTS `falcon_cia`.`fxp_poste_del`", "DROP TABLE IF EXISTS `falcon_cia`.`fxp_poste`",
                 "DELETE FROM `falcon_cia`.`prj` WHERE `id` IN (901, 902)")
     End Sub
@@ -45,6 +45,16 @@ Public Class Frm_Create_Alter_Prj_Tests
         Assert.Equal(1452, Adodb_Connection.Errors(0).NativeError)
         Assert.False(Execute("INSERT INTO `falcon_cia`.`prj_fxp_poste` (`id_prj`, `id_fxp_poste`, `sg_fxp_poste`, `ds_fxp_poste`) VALUES (903, 1, 'P1', 'Poste 1')", False, False))
         Assert.Equal(1452, Adodb_Connection.Errors(0).NativeError)
+
+        ' A copy that another table points at cannot be dropped: the log tells the server's reason.
+        Run_Sql("CREATE TABLE `falcon_cia`.`fxp_uso` (`id_prj` bigint, CONSTRAINT `fk_fxp_uso` FOREIGN KEY (`id_prj`) REFERENCES `prj_fxp_poste` (`id_prj`))")
+        Screen = New Frm_Create_Alter_Prj
+        Screen.Show()
+        Screen.Tsp_Tools_Bars_Tsb_Tables.PerformClick()
+        Screen.Clb_Tables_Name.SetItemChecked(Screen.Clb_Tables_Name.Items.IndexOf("fxp_poste"), True)
+        Screen.Tsp_Tools_Bars_Tsb_Create.PerformClick()
+        Assert.Contains("Error Drop Table Table: prj_fxp_poste - Cannot delete or update a parent row", Screen.Txt_Erros.Text)
+        Screen.Close()
     End Sub
 
 End Class

@@ -17,6 +17,10 @@ Public Class Frm_Create_Tables_Audit_Tests
     Private Function Open_Screen(Schema_Name As String, ParamArray Tables As String()) As Frm_Create_Tables_Audit
         Dim Screen As New Frm_Create_Tables_Audit
         Screen.Show()
+        Return Choose_Tables(Screen, Schema_Name, Tables)
+    End Function
+
+    Private Function Choose_Tables(Screen As Frm_Create_Tables_Audit, Schema_Name As String, ParamArray Tables As String()) As Frm_Create_Tables_Audit
         Screen.Cbx_Schema_Names.SelectedItem = Schema_Name
         Screen.Tsp_Tools_Bars_Tsb_Tables.PerformClick()
         For I = 0 To Screen.Clb_Tables_Name.Items.Count - 1
@@ -50,6 +54,14 @@ Public Class Frm_Create_Tables_Audit_Tests
                 "DELETE FROM `fxa_cia`.`poste` WHERE `codigo` = 'P1'")
         ' The update row keeps the old value of each changed column and NULL for the others.
         Assert.Equal({"Incluído|P1|1", "Desativado||1", "Excluído|P1|0"}, Audit_Rows("SELECT `ds_auditoria`, `codigo`, `ativo` FROM `fxa_audit`.`poste` ORDER BY `id_auditoria`"))
+
+        ' A table without a primary key gets no audit columns, so it gets no triggers either.
+        Run_Sql("CREATE TABLE `fxa_cia`.`nota` (`texto` varchar(10))")
+        Screen = Open_Screen("fxa_cia", "nota")
+        Screen.Tsp_Tools_Bars_Tsb_Create.PerformClick()
+        Assert.Contains("Error Create Triggers: nota", Screen.Txt_Erros.Text)
+        Screen.Close()
+        Run_Sql("INSERT INTO `fxa_cia`.`nota` VALUES ('N1')")
     End Sub
 
     <Fact>
@@ -93,7 +105,8 @@ Public Class Frm_Create_Tables_Audit_Tests
                 "CREATE TABLE `falcon_cia`.`fxa_rede` (`id` int NOT NULL AUTO_INCREMENT PRIMARY KEY, `nome` varchar(20) NOT NULL, `sigla` varchar(5) NOT NULL DEFAULT '')",
                 "INSERT INTO `falcon_cia`.`fxa_rede` (`nome`, `sigla`) VALUES ('R0', 'S0')")
         Try
-            Dim Screen = Open_Screen("falcon_cia", "fxa_rede")
+            ' The screen worked on another schema first; the audit schema follows the one chosen now.
+            Dim Screen = Choose_Tables(Open_Screen("fxa_cia"), "falcon_cia", "fxa_rede")
             Screen.Tsp_Tools_Bars_Tsb_Create.PerformClick()
             Screen.Tsp_Tools_Bars_Tsb_Nullale.PerformClick()
             ' The update row holds NULL in the unchanged `sigla`.

@@ -29,7 +29,7 @@ Public Class Frm_Pesquisa_Simples_Tests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Run_Sql("DROP TABLE IF EXISTS `falcon_cia`.`fxs_poste`", "DELETE FROM `falcon_cia`.`cnf_user_search_filter` WHERE `id_user` = " & Usuario.Id)
+        Run_Sql("DROP TRIGGER IF EXISTS `falcon_cia`.`fxs_recusa_filtro`", "DROP TABLE IF EXISTS `falcon_cia`.`fxs_poste`", "DELETE FROM `falcon_cia`.`cnf_user_search_filter` WHERE `id_user` = " & Usuario.Id)
         Owner.Close()
     End Sub
 
@@ -71,6 +71,17 @@ Public Class Frm_Pesquisa_Simples_Tests
     End Sub
 
     <Fact>
+    Public Sub Completed_Query_Without_Filters_Lists_Every_Row()
+        ' Schema, optional criterion and group by stay at their defaults; there is no filter combo.
+        Dim Dialog As New Frm_Pesquisa_Simples With {
+            .P1_Origin_Method = "Receive", .P2_Table_Name = "`fxs_poste`", .P4_Order_By = "`id`", .P5_Columns_Friend_Alignment = {{"Código", "D"}},
+            .P6_Columns_Name = {"`id`"}, .P7_Columns_Filter = {"`sigla`"}, .P12_Completed_Query = True}
+        Assert.Empty(Close_Dialogs(Sub() Dialog.Show(Owner)))
+        Assert.Equal("1,2,3", Found(Dialog))
+        Dialog.Close()
+    End Sub
+
+    <Fact>
     Public Sub Combo_Filter_Takes_Typed_Column_And_Zona_Livro_Conta_Forms()
         Dim Dialog = Open_Dialog()
         Dialog.Cmb_Filters.SelectedIndex = 1
@@ -81,7 +92,7 @@ Public Class Frm_Pesquisa_Simples_Tests
         Dialog.Cmb_Filters.SelectedIndex = 2
         Assert.True(Dialog.Gbx_Criterio_Zlc.Visible)
         For Each Form_Zlc In {({"001", "02", "000123"}, "1"), ({"001", "00", "000000"}, "1,2"), ({"001", "00", "000124"}, "2"),
-                              ({"000", "03", "000000"}, "3"), ({"000", "00", "000123"}, "1,3"), ({"001", "02", "000000"}, "1,2"), ({"000", "02", "000124"}, "2")}
+                              ({"000", "03", "000000"}, "3"), ({"000", "00", "000123"}, "1,3"), ({"001", "02", "000000"}, "1,2"), ({"000", "02", "000124"}, "2"), ({"001", "02", ""}, "1,2")}
             Dialog.Txt_Zona.Text = Form_Zlc.Item1(0) : Dialog.Txt_Livro.Text = Form_Zlc.Item1(1) : Dialog.Txt_Conta.Text = Form_Zlc.Item1(2)
             Raise(Dialog.Txt_Conta, "OnKeyDown", New KeyEventArgs(Keys.Enter))
             Assert.Equal(Form_Zlc.Item2, Found(Dialog))
@@ -108,6 +119,11 @@ Public Class Frm_Pesquisa_Simples_Tests
         Dialog.Btn_Pesquisar.PerformClick()
         Raise(Results(Dialog), "OnKeyDown", New KeyEventArgs(Keys.Enter))
         Assert.Equal({"1+poste", "2+Poste baixo"}, Owner.Received.ToArray)
+
+        ' A save the server refuses is rolled back, leaving no transaction open on the connection.
+        Run_Sql("CREATE TRIGGER `falcon_cia`.`fxs_recusa_filtro` BEFORE UPDATE ON `falcon_cia`.`cnf_user_search_filter` FOR EACH ROW SIGNAL SQLSTATE '45000'")
+        Open_Dialog().Close()
+        Assert.Equal(0L, CLng(Scalar("SELECT @@in_transaction")))
     End Sub
 
 End Class

@@ -31,6 +31,8 @@ Public Class Images_Tests
     Public Sub Saved_Pictures_Read_Back_The_Same()
         Dim Source As New PictureBox With {.Image = Picture(Color.Red)}
         Save_Image_Picture_Box(1, Source, "imagem", "fxi_foto")
+        ' The stored bytes are the encoded picture alone, with no spare buffer after it.
+        Assert.Equal(CLng(Png(Color.Red).Length), Scalar("SELECT LENGTH(`imagem`) FROM `falcon_cia`.`fxi_foto` WHERE `id` = 1"))
         Dim Icons As New ImageList
         Icons.Images.Add("verde", Picture(Color.Lime))
         Save_Image_Image_List(2, Icons, "verde", "imagem", "fxi_foto")

@@ -55,6 +55,9 @@ Public Class Mod_DataGridView_Tests
         Load("`id` = 2")
         Assert.Equal("2", Ids())
         Assert.Equal(0.0, Rows(0)("altura"))
+        ' The value after "=" is compared as it is, not read as SQL.
+        Assert.Empty(Close_Dialogs(Sub() Load("descricao = Poste baixo")))
+        Assert.Equal("2", Ids())
         Load("")
         Assert.Equal("1,2,3", Ids())
     End Sub

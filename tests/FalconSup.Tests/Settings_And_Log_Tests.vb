@@ -28,8 +28,11 @@ Public Class Settings_And_Log_Tests
     Public Sub Script_Update_Runs_Newer_Blocks_Once_And_Records_Version()
         Integracao.BD_Medicao = "fxu_medicao"
         Write_Script("fxu_update.sql")
-        Run_Sql("CREATE TABLE `fxu_medicao`.`v1` (`id` int)")
         Set_Config("sistema.versaoBancoDados", "Número Inteiro", 1)
+        ' Block 2 fails while its table is missing: the version stays, and block 3 waits for it.
+        Assert.False(Update_Version_Database("fxu_update.sql", "fxu"))
+        Assert.Equal(1, Get_Config("sistema.versaoBancoDados"))
+        Run_Sql("CREATE TABLE `fxu_medicao`.`v1` (`id` int)")
         Assert.True(Update_Version_Database("fxu_update.sql", "fxu"))
         Assert.Equal(3, Get_Config("sistema.versaoBancoDados"))
         Assert.Equal("2,3", Scalar("SELECT GROUP_CONCAT(`id` ORDER BY `id`) FROM `fxu_medicao`.`v1`"))

@@ -415,21 +415,21 @@ Public Class Clas_Main
         Dim strLinha As String = String.Empty
         Dim strToken_Begin As String = String.Empty
         Dim strToken_End As String = String.Empty
-        Dim strActual_Comparison_Column As String = String.Empty
-        Dim IsBackup_Table_Removed As Boolean = False
-        Dim chrTerminator_String As String = String.Empty
-        Dim terminator_medicao As String = String.Empty
+        Dim strComando_SQL As String = String.Empty
+        Dim IsEvent_Scheduler_On As Boolean = False
+        Dim strToken_Arquivamento_Eletronico As String = String.Empty
+        Dim strToken_Medicao As String = String.Empty
         Dim strSistemaVersaoBancoDados As String = String.Empty
-        Dim bytVersao_Script As Integer = 0
+        Dim intVersao_Script As Integer = 0
 
         Try
 
             strArquivo = My.Application.Info.DirectoryPath & "\" & File
             strToken_Begin = "--- BEG #"
             strToken_End = "--- END"
-            chrTerminator_String = "{arquivamento_eletronico}"
-            terminator_medicao = "{medicao}"
-            IsBackup_Table_Removed = Clas_MySQL.Get_Status_Event_Scheduler
+            strToken_Arquivamento_Eletronico = "{arquivamento_eletronico}"
+            strToken_Medicao = "{medicao}"
+            IsEvent_Scheduler_On = Clas_MySQL.Get_Status_Event_Scheduler
 
             'Verifica Última versão do Banco de Dados antes de iniciar a atualização
             strSistemaVersaoBancoDados = Clas_MySQL.Get_Config("sistema.versaoBancoDados", "", "", "configuracoes")
@@ -456,46 +456,46 @@ Public Class Clas_Main
 
                     If Left(strLinha.Trim, strToken_Begin.Trim.Length).ToUpper = strToken_Begin.ToUpper Then
                         'TOKEN-BEGIN Verifica a versão da atualização
-                        bytVersao_Script = CInt(Mid(strLinha, strToken_Begin.Length + 1).Trim)
-                    ElseIf bytVersao_Script > CInt(IIf(IsNumeric(strSistemaVersaoBancoDados), strSistemaVersaoBancoDados, 0)) Then
+                        intVersao_Script = CInt(Mid(strLinha, strToken_Begin.Length + 1).Trim)
+                    ElseIf intVersao_Script > CInt(IIf(IsNumeric(strSistemaVersaoBancoDados), strSistemaVersaoBancoDados, 0)) Then
                         If Left(strLinha.Trim, strToken_End.Trim.Length).ToUpper = strToken_End.ToUpper Then
                             'TOKEN-END  Executa a atualização
-                            If strActual_Comparison_Column.Trim <> "" Then
+                            If strComando_SQL.Trim <> "" Then
 
-                                If strActual_Comparison_Column.Contains(chrTerminator_String) Then
-                                    strActual_Comparison_Column = strActual_Comparison_Column.Replace(chrTerminator_String, Integracao.BD_ArquivamentoEletronico)
+                                If strComando_SQL.Contains(strToken_Arquivamento_Eletronico) Then
+                                    strComando_SQL = strComando_SQL.Replace(strToken_Arquivamento_Eletronico, Integracao.BD_ArquivamentoEletronico)
                                 End If
 
-                                If strActual_Comparison_Column.Contains(terminator_medicao) Then
-                                    strActual_Comparison_Column = strActual_Comparison_Column.Replace(terminator_medicao, Integracao.BD_Medicao)
+                                If strComando_SQL.Contains(strToken_Medicao) Then
+                                    strComando_SQL = strComando_SQL.Replace(strToken_Medicao, Integracao.BD_Medicao)
                                 End If
 
-                                If IsBackup_Table_Removed Then
-                                    strActual_Comparison_Column = "CREATE EVENT `job_" & DataBase.ToLower.Replace("`", "") & "_db_v" & bytVersao_Script & "` ON SCHEDULE AT CURRENT_TIMESTAMP + INTERVAL 2 SECOND " & _
+                                If IsEvent_Scheduler_On Then
+                                    strComando_SQL = "CREATE EVENT `job_" & DataBase.ToLower.Replace("`", "") & "_db_v" & intVersao_Script & "` ON SCHEDULE AT CURRENT_TIMESTAMP + INTERVAL 2 SECOND " & _
                                     ControlChars.CrLf & "DO BEGIN " & _
-                                    ControlChars.CrLf & strActual_Comparison_Column & _
+                                    ControlChars.CrLf & strComando_SQL & _
                                     ControlChars.CrLf & "END;"
                                 End If
 
                                 Try
-                                    Clas_MySQL.Adodb_Connection.Execute(strActual_Comparison_Column)
+                                    Clas_MySQL.Adodb_Connection.Execute(strComando_SQL)
                                     Retorno = True
                                 Catch ex As Exception
                                     ' A versão não avança e os blocos seguintes esperam: o bloco que falhou
                                     ' roda de novo na próxima atualização
-                                    Clas_MySQL.Record_Errors("Erro na atualização Versão: (" & bytVersao_Script & "): " & ex.Message, strActual_Comparison_Column)
+                                    Clas_MySQL.Record_Errors("Erro na atualização Versão: (" & intVersao_Script & "): " & ex.Message, strComando_SQL)
                                     Retorno = False
                                     Exit Do
                                 End Try
 
-                                strSistemaVersaoBancoDados = bytVersao_Script
-                                Clas_MySQL.Set_Config("sistema.versaoBancoDados", "Número Inteiro", bytVersao_Script, "", "", 0, "", "")
-                                strActual_Comparison_Column = ""
+                                strSistemaVersaoBancoDados = intVersao_Script
+                                Clas_MySQL.Set_Config("sistema.versaoBancoDados", "Número Inteiro", intVersao_Script, "", "", 0, "", "")
+                                strComando_SQL = ""
 
                             End If
                         Else
                             'Monta o comando SQL que será executado
-                            strActual_Comparison_Column &= strLinha.Trim & ControlChars.NewLine
+                            strComando_SQL &= strLinha.Trim & ControlChars.NewLine
                         End If
                     End If
 Next_Loop:
@@ -508,7 +508,7 @@ Next_Loop:
 
         Catch ex As Exception
             If objArquivo IsNot Nothing Then objArquivo.Close()
-            Clas_MySQL.Record_Errors("Erro na atualização Versão: (" & bytVersao_Script & "): " & ex.Message, strActual_Comparison_Column)
+            Clas_MySQL.Record_Errors("Erro na atualização Versão: (" & intVersao_Script & "): " & ex.Message, strComando_SQL)
             Return False
         End Try
 

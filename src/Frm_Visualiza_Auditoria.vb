@@ -157,20 +157,19 @@ Public Class Frm_Visualiza_Auditoria
 
     Private Sub Load_DataGridView()
 
-        Dim _ldtb_Parte_Where As String = ""
-        Dim _ldtb_Condicoes_DS As String = ""
-        Dim _ldtb_Parte_Union As String = ""
+        Dim _lstr_Parte_Where As String = ""
+        Dim _lstr_Condicoes_DS As String = ""
         Dim _larr_Table_Union() As String = Me.Get_Tables_Union(Me.istr_Tabela)
-        Dim _ldtb_Parte_Select As String = ""
+        Dim _lstr_Parte_Select As String = ""
 
         ' An id of 0 or less applies no id restriction, so all rows are listed.
-        _ldtb_Parte_Where = _ldtb_Parte_Where & IIf(Me.idbl_Id > 0, " WHERE `id` = " & Me.idbl_Id, "")
+        _lstr_Parte_Where = _lstr_Parte_Where & IIf(Me.idbl_Id > 0, " WHERE `id` = " & Me.idbl_Id, "")
 
         ' The user filter is joined with AND when an id condition already opened the WHERE clause.
-        _ldtb_Parte_Where = _ldtb_Parte_Where & IIf(Me.istr_Filtro.Trim.Length > 0, IIf(_ldtb_Parte_Where.Trim.Length > 0, " AND ", " WHERE ") & Me.istr_Filtro, "")
+        _lstr_Parte_Where = _lstr_Parte_Where & IIf(Me.istr_Filtro.Trim.Length > 0, IIf(_lstr_Parte_Where.Trim.Length > 0, " AND ", " WHERE ") & Me.istr_Filtro, "")
 
         ' The period ("De"/"Até") takes whole days, from the start day to the end of the finish day.
-        _ldtb_Parte_Where = _ldtb_Parte_Where & IIf(_ldtb_Parte_Where.Trim.Length > 0, " AND ", " WHERE ") & "`dt_auditoria` BETWEEN '" & Set_Date_MySql(Me.Dtp_Start.Value) & "' AND '" & Set_Date_MySql(Me.Dtp_Finish.Value) & " 23:59:59'"
+        _lstr_Parte_Where = _lstr_Parte_Where & IIf(_lstr_Parte_Where.Trim.Length > 0, " AND ", " WHERE ") & "`dt_auditoria` BETWEEN '" & Set_Date_MySql(Me.Dtp_Start.Value) & "' AND '" & Set_Date_MySql(Me.Dtp_Finish.Value) & " 23:59:59'"
 
         ' The action filter is added only when at least one action box is unchecked. With all five
         ' checked, no `ds_auditoria` condition is added, so rows with any other value still show.
@@ -180,38 +179,38 @@ Public Class Frm_Visualiza_Auditoria
                 Me.Chk_Activated.Checked) OrElse Not Me.Chk_Exclude.Checked Then
 
             If Me.Chk_Include.Checked Then
-                _ldtb_Condicoes_DS = _ldtb_Condicoes_DS & IIf(_ldtb_Condicoes_DS.Trim.Length > 0, " OR ", "") & "`ds_auditoria` = 'Incluído'"
+                _lstr_Condicoes_DS = _lstr_Condicoes_DS & IIf(_lstr_Condicoes_DS.Trim.Length > 0, " OR ", "") & "`ds_auditoria` = 'Incluído'"
             End If
 
             If Me.Chk_Alter.Checked Then
-                _ldtb_Condicoes_DS = _ldtb_Condicoes_DS & IIf(_ldtb_Condicoes_DS.Trim.Length > 0, " OR ", "") & "`ds_auditoria` = 'Alterado'"
+                _lstr_Condicoes_DS = _lstr_Condicoes_DS & IIf(_lstr_Condicoes_DS.Trim.Length > 0, " OR ", "") & "`ds_auditoria` = 'Alterado'"
             End If
 
             If Me.Chk_Deactivate.Checked Then
-                _ldtb_Condicoes_DS = _ldtb_Condicoes_DS & IIf(_ldtb_Condicoes_DS.Trim.Length > 0, " OR ", "") & "`ds_auditoria` = 'Desativado'"
+                _lstr_Condicoes_DS = _lstr_Condicoes_DS & IIf(_lstr_Condicoes_DS.Trim.Length > 0, " OR ", "") & "`ds_auditoria` = 'Desativado'"
             End If
 
             If Me.Chk_Activated.Checked Then
-                _ldtb_Condicoes_DS = _ldtb_Condicoes_DS & IIf(_ldtb_Condicoes_DS.Trim.Length > 0, " OR ", "") & "`ds_auditoria` = 'Ativado'"
+                _lstr_Condicoes_DS = _lstr_Condicoes_DS & IIf(_lstr_Condicoes_DS.Trim.Length > 0, " OR ", "") & "`ds_auditoria` = 'Ativado'"
             End If
 
             If Me.Chk_Exclude.Checked Then
-                _ldtb_Condicoes_DS = _ldtb_Condicoes_DS & IIf(_ldtb_Condicoes_DS.Trim.Length > 0, " OR ", "") & "`ds_auditoria` = 'Excluído'"
+                _lstr_Condicoes_DS = _lstr_Condicoes_DS & IIf(_lstr_Condicoes_DS.Trim.Length > 0, " OR ", "") & "`ds_auditoria` = 'Excluído'"
             End If
 
-            If _ldtb_Condicoes_DS.Trim.Length > 0 Then
-                _ldtb_Parte_Where = _ldtb_Parte_Where & IIf(_ldtb_Parte_Where.Trim.Length > 0, " AND ", " WHERE ") & "(" & _ldtb_Condicoes_DS & ")"
+            If _lstr_Condicoes_DS.Trim.Length > 0 Then
+                _lstr_Parte_Where = _lstr_Parte_Where & IIf(_lstr_Parte_Where.Trim.Length > 0, " AND ", " WHERE ") & "(" & _lstr_Condicoes_DS & ")"
             End If
 
         End If
 
         ' Backticks are stripped before the names are wrapped in backticks, so a name cannot close
         ' the identifier quoting early.
-        _ldtb_Parte_Select = "SELECT " & Me.Mount_Columns_Comment(Me.istr_Tabela, Me.istr_Base_Dados) & " FROM `" & _
+        _lstr_Parte_Select = "SELECT " & Me.Mount_Columns_Comment(Me.istr_Tabela, Me.istr_Base_Dados) & " FROM `" & _
                              Me.istr_Base_Dados.Replace("`", "") & "`.`" & Me.istr_Tabela.Replace("`", "") & "`" & _
-                             _ldtb_Parte_Where
+                             _lstr_Parte_Where
 
-        Call Clas_MySQL.FillDataGrid(_ldtb_Parte_Select, Me.Dgw_Auditoria)
+        Call Clas_MySQL.FillDataGrid(_lstr_Parte_Select, Me.Dgw_Auditoria)
 
     End Sub
 

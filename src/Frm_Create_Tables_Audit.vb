@@ -587,7 +587,7 @@ Public Class Frm_Create_Tables_Audit
         Dim Lcl_Coluna_Flag_Use_Version_Control As Boolean = False
         Dim Lcl_Coluna_Flag_Use_Version_Control_Del As Boolean = False
         Dim Lcl_Coluna_Flag_Use_Version_Control_Dlo As Boolean = False
-        Dim Lcl_Cond_Where As String = Me.Mount_Column_Trigger_Update(Table_Name, Lcl_Columns_New, Lcl_Columns_OLD)
+        Dim Lcl_Columns_Set As String = Me.Mount_Column_Trigger_Update(Table_Name, Lcl_Columns_New, Lcl_Columns_OLD)
 
         Try
             ' Verifica se há as colunas flags de controle
@@ -672,7 +672,7 @@ Public Class Frm_Create_Tables_Audit
             ' while id_auditoria is filled by AUTO_INCREMENT.
             Lcl_String_SQL &= IIf(Lcl_Coluna_Flag_Use_Version_Control Or Lcl_Coluna_Flag_Use_Version_Control_Del Or Lcl_Coluna_Flag_Use_Version_Control_Dlo, "  ", "") & "    `dt_auditoria` = CURRENT_TIMESTAMP()" & vbNewLine
             Lcl_String_SQL &= IIf(Lcl_Coluna_Flag_Use_Version_Control Or Lcl_Coluna_Flag_Use_Version_Control_Del Or Lcl_Coluna_Flag_Use_Version_Control_Dlo, "  ", "") & "  , `ds_auditoria` = @SITUACAO" & vbNewLine
-            Lcl_String_SQL &= IIf(Lcl_Coluna_Flag_Use_Version_Control Or Lcl_Coluna_Flag_Use_Version_Control_Del Or Lcl_Coluna_Flag_Use_Version_Control_Dlo, "", "") & Lcl_Cond_Where & vbNewLine
+            Lcl_String_SQL &= Lcl_Columns_Set & vbNewLine
 
             If Lcl_Coluna_Flag_Use_Version_Control Or Lcl_Coluna_Flag_Use_Version_Control_Del Or Lcl_Coluna_Flag_Use_Version_Control_Dlo Then
                 Lcl_String_SQL &= "  END IF;" & vbNewLine

@@ -216,7 +216,7 @@ Public Class Clas_Main
 
         If Clas_MySQL.Query_Consult(strSQL, rstHeader, True, True) Then
             With rstHeader
-                If .State = 1 Then
+                If .State = ObjectStateEnum.adStateOpen Then
                     If rstHeader.RecordCount > 0 Then
                         Return rstHeader
                     Else
@@ -241,7 +241,7 @@ Public Class Clas_Main
             If Clas_MySQL.Query_Consult("SELECT `id` FROM `" & Integracao.BD_Dominio.Replace("`", "") & "`.`sistemas` " & _
                         "WHERE `prefixo_tabelas` = '" & Set_String_MySql(If(Table_Prefix, "")) & "' ", rst, True, True) Then
                 With rst
-                    If .State = 1 Then
+                    If .State = ObjectStateEnum.adStateOpen Then
                         If rst.RecordCount > 0 Then
                             Id_Sistema = IIf(IsDBNull(.Fields("id").Value) = True, 0, .Fields("id").Value)
                         End If
@@ -638,7 +638,7 @@ Next_Loop:
 
         If Clas_MySQL.Query_Consult(strSQL, rstRecordset, True, True) Then
             With rstRecordset
-                If .State = 1 Then
+                If .State = ObjectStateEnum.adStateOpen Then
                     If rstRecordset.RecordCount > 0 Then
                         Do While Not .EOF
                             ObjComboBox.Items.Add(New Clas_ComboBox_DDS(CLng(IIf(IsDBNull(.Fields(Sql_Coluna_Id.Replace("`", "")).Value), 0, .Fields(Sql_Coluna_Id.Replace("`", "")).Value)), IIf(IsDBNull(.Fields(Sql_Coluna_Texto.Replace("`", "")).Value), "", .Fields(Sql_Coluna_Texto.Replace("`", "")).Value).ToString))
@@ -684,7 +684,7 @@ Next_Loop:
             If table_name.Trim <> "" Then
                 If Clas_MySQL.Query_Consult(strSQL, rstConsult, True, True) Then
                     With rstConsult
-                        If .State = 1 Then
+                        If .State = ObjectStateEnum.adStateOpen Then
                             If .RecordCount > 0 Then
                                 str_Return = IIf(IsDBNull(rstConsult.Fields("TABLE_COMMENT").Value), table_name, rstConsult.Fields("TABLE_COMMENT").Value)
                             End If
@@ -779,7 +779,7 @@ Next_Loop:
 
             If Clas_MySQL.Query_Consult(strSQL, rst, True, True) Then
                 With rst
-                    If .State = 1 Then
+                    If .State = ObjectStateEnum.adStateOpen Then
                         blnExiste = .RecordCount > 0
                         .Close()
                     End If
@@ -821,7 +821,7 @@ Next_Loop:
 
             If Clas_MySQL.Query_Consult(str_SQL, rst_ForeignKeys, True, True) Then
                 With rst_ForeignKeys
-                    If .State = 1 Then
+                    If .State = ObjectStateEnum.adStateOpen Then
                         If .RecordCount > 0 Then
                             Do While Not .EOF
                                 'Verifica se o registro está sendo utilizado em alguma tabela complementar
@@ -869,7 +869,7 @@ Next_Loop:
 
             If Clas_MySQL.Query_Consult(strSQL, rstConsult, True, True) Then
                 With rstConsult
-                    If .State = 1 Then
+                    If .State = ObjectStateEnum.adStateOpen Then
                         If .RecordCount > 0 Then
                             str_Return = IIf(IsDBNull(.Fields("DATA_TYPE").Value) = True, "", .Fields("DATA_TYPE").Value)
                         End If
@@ -899,7 +899,7 @@ Next_Loop:
         Try
             If Clas_MySQL.Query_Consult(strSQL, rstConsult, True, True) Then
                 With rstConsult
-                    If .State = 1 Then
+                    If .State = ObjectStateEnum.adStateOpen Then
                         If .RecordCount > 0 Then
                             blnExiste = True
                         End If

@@ -49,8 +49,7 @@ Public Class Frm_Create_Alter_Prj
                       "ORDER BY `t1`.TABLE_NAME ASC"
                 If Query_Consult(Sql, Rst, True, True) Then
                     With Rst
-                        ' State 1 is adStateOpen.
-                        If .State = 1 Then
+                        If .State = ADODB.ObjectStateEnum.adStateOpen Then
                             If .RecordCount > 0 Then
                                 Do Until .EOF
                                     Table_Name = IIf(IsDBNull(.Fields("TABLE_NAME").Value), "", .Fields("TABLE_NAME").Value)
@@ -202,7 +201,7 @@ Public Class Frm_Create_Alter_Prj
             'sg_tipo_prj_movto_item e ds_tipo_prj_movto_item
             If Query_Consult(Sql, Rst, True, True) Then
                 With Rst
-                    If .State = 1 Then
+                    If .State = ADODB.ObjectStateEnum.adStateOpen Then
                         If .RecordCount > 0 Then
                             Do While Not .EOF
                                 Column_Name = IIf(IsDBNull(.Fields("COLUMN_NAME").Value), "", .Fields("COLUMN_NAME").Value)
@@ -300,7 +299,7 @@ Public Class Frm_Create_Alter_Prj
         Try
             If Query_Consult(Sql, Rst, True, True) Then
                 With Rst
-                    If .State = 1 Then
+                    If .State = ADODB.ObjectStateEnum.adStateOpen Then
                         If .RecordCount > 0 Then
                             Do While Not .EOF
                                 Name_Key = IIf(IsDBNull(.Fields("NAME").Value), "", .Fields("NAME").Value)
@@ -425,7 +424,7 @@ Public Class Frm_Create_Alter_Prj
 
                 If Query_Consult(Sql_Condition, Rst, True, True) Then
                     With Rst
-                        If .State = 1 Then
+                        If .State = ADODB.ObjectStateEnum.adStateOpen Then
                             If .RecordCount > 0 Then
                                 Do While Not .EOF
                                     Column_Name = IIf(IsDBNull(.Fields("COLUMN_NAME").Value), "", .Fields("COLUMN_NAME").Value)

@@ -939,8 +939,7 @@ Public Class Frm_Create_Tables_Audit
 
             If Query_Consult(Lcl_String_SQL, Lcl_Recordset, True, True) Then
                 With Lcl_Recordset
-                    ' 1 is adStateOpen.
-                    If .State = 1 Then
+                    If .State = ObjectStateEnum.adStateOpen Then
                         'Verifica se existe o registro.
                         If .RecordCount = 0 Then
                             ' Trata-se de auditoria nova, não há base de dados de auditoria, cria base de dados de auditoria.
@@ -1067,7 +1066,7 @@ Public Class Frm_Create_Tables_Audit
 
             If Query_Consult(Lcl_String_SQL, Lcl_Recordset, True, True) Then
                 With Lcl_Recordset
-                    If .State = 1 Then
+                    If .State = ObjectStateEnum.adStateOpen Then
 
                         'Verifica se existe o registro.
                         If .RecordCount > 0 Then

@@ -96,8 +96,8 @@ Public Module Mod_Hand
 
                 With Adodb_Recordset
 
-                    ' State 1 is adStateOpen; only an open recordset is read and closed.
-                    If .State = 1 Then
+                    ' Only an open recordset is read and closed.
+                    If .State = ADODB.ObjectStateEnum.adStateOpen Then
 
                         If .RecordCount > 0 Then
 
@@ -177,7 +177,7 @@ Public Module Mod_Hand
 
                 With Adodb_Recordset
 
-                    If .State = 1 Then
+                    If .State = ADODB.ObjectStateEnum.adStateOpen Then
 
                         If .RecordCount > 0 Then
 
@@ -240,7 +240,7 @@ Public Module Mod_Hand
 
                 With ADORecordset
 
-                    If .State = 1 Then
+                    If .State = ADODB.ObjectStateEnum.adStateOpen Then
 
                         If .RecordCount > 0 Then
 
@@ -307,7 +307,7 @@ Public Module Mod_Hand
 
                 With ADORecordset
 
-                    If .State = 1 Then
+                    If .State = ADODB.ObjectStateEnum.adStateOpen Then
 
                         If .RecordCount > 0 Then
 
@@ -381,7 +381,7 @@ Public Module Mod_Hand
 
                 With ADORecordset
 
-                    If .State = 1 Then
+                    If .State = ADODB.ObjectStateEnum.adStateOpen Then
 
                         If .RecordCount > 0 Then
 
@@ -465,7 +465,7 @@ Public Module Mod_Hand
 
                 With ADORecordset
 
-                    If .State = 1 Then
+                    If .State = ADODB.ObjectStateEnum.adStateOpen Then
 
                         If .RecordCount > 0 Then
 
@@ -544,7 +544,7 @@ Public Module Mod_Hand
 
                 With Adodb_Recordset
 
-                    If .State = 1 Then
+                    If .State = ADODB.ObjectStateEnum.adStateOpen Then
 
                         If .RecordCount > 0 Then
 
@@ -615,7 +615,7 @@ Public Module Mod_Hand
 
                 With Adodb_Recordset
 
-                    If .State = 1 Then
+                    If .State = ADODB.ObjectStateEnum.adStateOpen Then
 
                         If .RecordCount > 0 Then
 
@@ -687,7 +687,7 @@ Public Module Mod_Hand
 
                 With Adodb_Recordset
 
-                    If .State = 1 Then
+                    If .State = ADODB.ObjectStateEnum.adStateOpen Then
 
                         If .RecordCount > 0 Then
 
@@ -748,7 +748,7 @@ Public Module Mod_Hand
 
                 With Adodb_Local_Table
 
-                    If .State = 1 Then
+                    If .State = ADODB.ObjectStateEnum.adStateOpen Then
 
                         If .RecordCount > 0 Then
 
@@ -811,7 +811,7 @@ Public Module Mod_Hand
 
                 With Adodb_Recordset
 
-                    If .State = 1 Then
+                    If .State = ADODB.ObjectStateEnum.adStateOpen Then
 
                         If .RecordCount > 0 Then
 
@@ -881,7 +881,7 @@ Public Module Mod_Hand
 
                 With Adodb_Recordset
 
-                    If .State = 1 Then
+                    If .State = ADODB.ObjectStateEnum.adStateOpen Then
 
                         If .RecordCount > 0 Then
 
@@ -946,7 +946,7 @@ Public Module Mod_Hand
 
                 With ADORecordset
 
-                    If .State = 1 Then
+                    If .State = ADODB.ObjectStateEnum.adStateOpen Then
 
                         If .RecordCount > 0 Then
 
@@ -1011,7 +1011,7 @@ Public Module Mod_Hand
 
                 With ADORecordset
 
-                    If .State = 1 Then
+                    If .State = ADODB.ObjectStateEnum.adStateOpen Then
 
                         If .RecordCount > 0 Then
 
@@ -1092,7 +1092,7 @@ Public Module Mod_Hand
 
                 With ADORecordset
 
-                    If .State = 1 Then
+                    If .State = ADODB.ObjectStateEnum.adStateOpen Then
 
                         ' True as soon as the query returns at least one row; Field only has to be
                         ' a valid select list.
@@ -1149,7 +1149,7 @@ Public Module Mod_Hand
 
                 With ADORecordset
 
-                    If .State = 1 Then
+                    If .State = ADODB.ObjectStateEnum.adStateOpen Then
 
                         If .RecordCount > 0 Then
 
@@ -1225,7 +1225,7 @@ Public Module Mod_Hand
 
                         With Adodb_Image
 
-                            If .State = 1 Then
+                            If .State = ADODB.ObjectStateEnum.adStateOpen Then
 
                                 If .RecordCount > 0 Then
 
@@ -1311,7 +1311,7 @@ Public Module Mod_Hand
 
                         With Adodb_Image
 
-                            If .State = 1 Then
+                            If .State = ADODB.ObjectStateEnum.adStateOpen Then
 
                                 If .RecordCount > 0 Then
 
@@ -1380,7 +1380,7 @@ Public Module Mod_Hand
 
                 With Adodb_Recordset
 
-                    If .State = 1 Then
+                    If .State = ADODB.ObjectStateEnum.adStateOpen Then
 
                         If .RecordCount > 0 Then
 
@@ -1437,7 +1437,7 @@ Public Module Mod_Hand
 
                 With Adodb_Recordset
 
-                    If .State = 1 Then
+                    If .State = ADODB.ObjectStateEnum.adStateOpen Then
 
                         If .RecordCount > 0 Then
 
@@ -1534,7 +1534,7 @@ Public Module Mod_Hand
 
                     With Adodb_Recordset
 
-                        If .State = 1 Then
+                        If .State = ADODB.ObjectStateEnum.adStateOpen Then
 
                             If .RecordCount > 0 Then
 
@@ -1767,7 +1767,7 @@ Public Module Mod_Hand
 
                 With Adodb_Recordset
 
-                    If .State = 1 Then
+                    If .State = ADODB.ObjectStateEnum.adStateOpen Then
 
                         If .RecordCount > 0 Then
 

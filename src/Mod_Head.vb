@@ -663,9 +663,8 @@ Public Module Mod_Head
         Dim StreamOwner As MemoryStream
         Try
             With Adodb_RecordSet_Owner
-                ' State 1 is an open recordset. Any failure, including a null field, returns
-                ' Nothing.
-                If .State = 1 Then 'front end aberto
+                ' Any failure, including a null field, returns Nothing.
+                If .State = ADODB.ObjectStateEnum.adStateOpen Then 'front end aberto
                     If .RecordCount > 0 Then
                         ImageAsBytes = CType(.Fields(Field_Image).Value, Byte())
                         StreamOwner = New MemoryStream(ImageAsBytes)

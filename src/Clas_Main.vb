@@ -105,8 +105,8 @@ Public Class Clas_Main
         Dim ValueNames As String() = Localkey.GetValueNames
         Localkey.Close()
         For Each NameOfValue In ValueNames
-            If NameOfValue.ToString.ToLower.Contains("mysql odbc") = True Then
-                Driver = NameOfValue.ToString
+            If NameOfValue.ToLower.Contains("mysql odbc") = True Then
+                Driver = NameOfValue
                 Version = Mod_Head.Numeric_Only(Driver)
                 If IsNumeric(Version) Then
                     Verion_Number = Convert.ToInt16(Version.Substring(0, 1))
@@ -603,7 +603,7 @@ Next_Loop:
 
         If aintCampo = 0 Then
 
-            Return Convert.ToInt32((CType(ObjComboBox.SelectedItem, Clas_ComboBox_DDS)).Id.ToString)
+            Return Convert.ToInt32(CType(ObjComboBox.SelectedItem, Clas_ComboBox_DDS).Id)
 
         ElseIf aintCampo = 1 Then
 

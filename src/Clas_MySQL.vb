@@ -403,7 +403,7 @@ Public Class Clas_MySQL
                 If .Errors.Count > 0 Then
                     ' The last ADO error is reported, since the driver usually gives the most
                     ' specific message last.
-                    Return "Erro: " & .Errors.Item(.Errors.Count - 1).Description.ToString
+                    Return "Erro: " & .Errors.Item(.Errors.Count - 1).Description
                 Else
                     Return "Erro: " & ex.Message
                 End If

@@ -25,7 +25,7 @@ Public Class Frm_Cadastro_Cnf_DDA
         istr_Criterio_Owner = pCriterio
 
         '' Adiciona qualquer inicialização após a chamada InitializeComponent().
-        Istr_Table_Name = "`" & Mod_Head.Normalize_Table_Name(Name.ToString) & "`"
+        Istr_Table_Name = "`" & Mod_Head.Normalize_Table_Name(Name) & "`"
     End Sub
 
     Private Sub Frm_Cadastro_Cnf_DDA_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

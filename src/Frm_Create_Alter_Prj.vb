@@ -69,7 +69,7 @@ Public Class Frm_Create_Alter_Prj
             ' The provider's last ADODB error is preferred over the .NET message when one exists.
             With Adodb_Connection
                 If .Errors.Count > 0 Then
-                    MessageBox.Show("Erro: " & .Errors(.Errors.Count - 1).Description.ToString, Default_MessageBox_System, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    MessageBox.Show("Erro: " & .Errors(.Errors.Count - 1).Description, Default_MessageBox_System, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Else
                     MessageBox.Show("Erro: " & ex.Message, Default_MessageBox_System, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End If

@@ -229,7 +229,7 @@ Public Class Frm_Create_Tables_Audit
             Catch ex As Exception
                 With Adodb_Connection
                     If .Errors.Count > 0 Then
-                        MessageBox.Show("Erro: " & .Errors(.Errors.Count - 1).Description.ToString(), Default_MessageBox_System, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        MessageBox.Show("Erro: " & .Errors(.Errors.Count - 1).Description, Default_MessageBox_System, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Else
                         MessageBox.Show("Erro: " & ex.Message, Default_MessageBox_System, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End If
@@ -325,7 +325,7 @@ Public Class Frm_Create_Tables_Audit
             Catch ex As Exception
                 With Adodb_Connection
                     If .Errors.Count > 0 Then
-                        MessageBox.Show("Erro: " & .Errors(.Errors.Count - 1).Description.ToString(), Default_MessageBox_System, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        MessageBox.Show("Erro: " & .Errors(.Errors.Count - 1).Description, Default_MessageBox_System, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Else
                         MessageBox.Show("Erro: " & ex.Message, Default_MessageBox_System, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End If

@@ -213,9 +213,9 @@ Public Class Frm_Create_Views
             ' empty.
             With Clas_MySQL.Adodb_Connection
                 If .Errors.Count > 0 Then
-                    Call Me.Set_Error(.Errors.Item(.Errors.Count - 1).Description.ToString)
+                    Call Me.Set_Error(.Errors.Item(.Errors.Count - 1).Description)
                 Else
-                    Call Me.Set_Error(ex.Message.ToString)
+                    Call Me.Set_Error(ex.Message)
                 End If
             End With
         Finally
@@ -296,9 +296,9 @@ Public Class Frm_Create_Views
 
             With Clas_MySQL.Adodb_Connection
                 If .Errors.Count > 0 Then
-                    Call Me.Set_Error(.Errors.Item(.Errors.Count - 1).Description.ToString)
+                    Call Me.Set_Error(.Errors.Item(.Errors.Count - 1).Description)
                 Else
-                    Call Me.Set_Error(ex.Message.ToString)
+                    Call Me.Set_Error(ex.Message)
                 End If
             End With
         Finally
@@ -375,9 +375,9 @@ Public Class Frm_Create_Views
 
             With Clas_MySQL.Adodb_Connection
                 If .Errors.Count > 0 Then
-                    Call Me.Set_Error(.Errors.Item(.Errors.Count - 1).Description.ToString)
+                    Call Me.Set_Error(.Errors.Item(.Errors.Count - 1).Description)
                 Else
-                    Call Me.Set_Error(ex.Message.ToString)
+                    Call Me.Set_Error(ex.Message)
                 End If
             End With
         Finally
@@ -557,9 +557,9 @@ Public Class Frm_Create_Views
             '----- Registra o erro
             With Clas_MySQL.Adodb_Connection
                 If .Errors.Count > 0 Then
-                    Call Me.Set_Error(.Errors.Item(.Errors.Count - 1).Description.ToString)
+                    Call Me.Set_Error(.Errors.Item(.Errors.Count - 1).Description)
                 Else
-                    Call Me.Set_Error(ex.Message.ToString)
+                    Call Me.Set_Error(ex.Message)
                 End If
             End With
         End Try
@@ -609,9 +609,9 @@ Public Class Frm_Create_Views
             '----- Registra o erro
             With Clas_MySQL.Adodb_Connection
                 If .Errors.Count > 0 Then
-                    Call Me.Set_Error(.Errors.Item(.Errors.Count - 1).Description.ToString)
+                    Call Me.Set_Error(.Errors.Item(.Errors.Count - 1).Description)
                 Else
-                    Call Me.Set_Error(ex.Message.ToString)
+                    Call Me.Set_Error(ex.Message)
                 End If
             End With
         End Try
@@ -930,9 +930,9 @@ Public Class Frm_Create_Views
             '----- Registra o erro
             With Clas_MySQL.Adodb_Connection
                 If .Errors.Count > 0 Then
-                    Call Me.Set_Error(.Errors.Item(.Errors.Count - 1).Description.ToString)
+                    Call Me.Set_Error(.Errors.Item(.Errors.Count - 1).Description)
                 Else
-                    Call Me.Set_Error(ex.Message.ToString)
+                    Call Me.Set_Error(ex.Message)
                 End If
             End With
         End Try
@@ -1196,9 +1196,9 @@ Public Class Frm_Create_Views
             '----- Registra o erro
             With Clas_MySQL.Adodb_Connection
                 If .Errors.Count > 0 Then
-                    Call Me.Set_Error(.Errors.Item(.Errors.Count - 1).Description.ToString)
+                    Call Me.Set_Error(.Errors.Item(.Errors.Count - 1).Description)
                 Else
-                    Call Me.Set_Error(ex.Message.ToString)
+                    Call Me.Set_Error(ex.Message)
                 End If
             End With
 
@@ -1270,9 +1270,9 @@ Public Class Frm_Create_Views
             '----- Registra o erro
             With Clas_MySQL.Adodb_Connection
                 If .Errors.Count > 0 Then
-                    Call Me.Set_Error(.Errors.Item(.Errors.Count - 1).Description.ToString)
+                    Call Me.Set_Error(.Errors.Item(.Errors.Count - 1).Description)
                 Else
-                    Call Me.Set_Error(ex.Message.ToString)
+                    Call Me.Set_Error(ex.Message)
                 End If
             End With
 

@@ -108,7 +108,7 @@ Public Class Frm_Dialog_Color
         Dim li_Color_Pos As Integer = 0
         If Not _Color.IsEmpty Then
             ' Colors not created by name (for example FromArgb) do not match any entry and get -1.
-            li_Color_Pos = Array.IndexOf(istr_Color_Name, _Color.Name.ToString)
+            li_Color_Pos = Array.IndexOf(istr_Color_Name, _Color.Name)
             If li_Color_Pos >= 0 Then
                 If Not rbt Is Nothing Then
                     rbt(li_Color_Pos).Checked = True

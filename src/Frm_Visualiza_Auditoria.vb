@@ -276,7 +276,7 @@ Public Class Frm_Visualiza_Auditoria
             With Clas_MySQL.Adodb_Connection
 
                 If .Errors.Count > 0 Then
-                    MessageBox.Show("Erro: " & .Errors(.Errors.Count - 1).Description.ToString,
+                    MessageBox.Show("Erro: " & .Errors(.Errors.Count - 1).Description,
                                     Default_MessageBox_System, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Else
                     MessageBox.Show("Erro: " & ex.Message,

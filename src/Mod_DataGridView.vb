@@ -108,7 +108,7 @@ Public Module Mod_DataGridView
                         Lstr_Data_Type = Get_Data_Type(Istr_Table_Name, El_Coluna, Istr_Schema_Name)
 
                         'Seleciona o DataType Correto da Coluna
-                        Select Case Lstr_Data_Type.ToString.ToLower
+                        Select Case Lstr_Data_Type.ToLower
                             Case "varchar", "char", "longtext", "text", "enum", "mediumtext", "set", "varbinary"
                                 .Add(El_Coluna, GetType(String))
                             Case "bigint", "decimal", "double"

@@ -193,7 +193,7 @@ Public Module Mod_Head
                 ' later month. Otherwise the finish is the end of the start month and the start
                 ' moves Month_Set months back. For example, a start of 10/01 with 2 months and a
                 ' later today gives 01/01 to 31/03.
-                If CType(DateAdd(DateInterval.Month, Month_Set, Dtp_Start.Value), Date).Date < Date.Now.Date Then
+                If DateAdd(DateInterval.Month, Month_Set, Dtp_Start.Value).Date < Date.Now.Date Then
                     Dtp_Finish.Value = DateAdd(DateInterval.Month, Month_Set, Dtp_Start.Value)
                     Dtp_Finish.Value = DateSerial(Dtp_Finish.Value.Year, Dtp_Finish.Value.Month, Get_Last_Day_Month(Dtp_Finish.Value.Month, Dtp_Finish.Value.Year))
                 Else
@@ -356,7 +356,7 @@ Public Module Mod_Head
             ' With 8 or 9 digits the default DDD is used. With 10 or 11 digits the first two
             ' digits become the area code, e.g. 11987654321 -> "(11) 98765-4321". Any other length
             ' falls back to the zero placeholder.
-            Select Case Number_Only.ToString.Length
+            Select Case Number_Only.Length
                 Case 8
                     Phone_Format = "(" & DDD_Default & ") " & Left(Number_Only, 4) & "-" & Right(Number_Only, 4)
                 Case 9
@@ -744,7 +744,7 @@ Public Module Mod_Head
             For I_Item_Image As Integer = 0 To .Count - 1 Step 1
                 ' Combo item i must match image index i, because ComboBox_DrawItem draws
                 ' Images(e.Index).
-                ComboBox_Owner.Items.Add(.Keys(I_Item_Image).ToString)
+                ComboBox_Owner.Items.Add(.Keys(I_Item_Image))
             Next
         End With
         'III. Terceira parte; Caso ja faça alguma interação, pode ser mantido a parte iii, caso contrario; basta comentar

@@ -621,7 +621,6 @@ Next_Loop:
         Dim intSelectedIndex As Integer = 0
         Dim strSQL As String = ""
         Dim rstRecordset As New Recordset
-        Dim ImgCancel As Image = Nothing
 
         ObjComboBox.Items.Clear()
 

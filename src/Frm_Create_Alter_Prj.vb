@@ -260,9 +260,6 @@ Public Class Frm_Create_Alter_Prj
     ''' pass runs first.
     ''' </summary>
     Private Sub Create_Table_Prj(Table_Name As String)
-        Dim SQL_Delete As Boolean = False
-        Dim SQL_Update As Boolean = False
-        Dim SQL_Insert As Boolean = False
         Dim Sql As String = "CREATE TABLE `" & Integracao.BD_Falcon & "`.`prj_" & Table_Name & "` " & _
               "LIKE `" & Integracao.BD_Falcon & "`.`" & Table_Name & "`;"
         Try
@@ -489,7 +486,6 @@ Public Class Frm_Create_Alter_Prj
     ''' </summary>
     Private Sub Create_Constraint(Table_Name As String)
         Dim Sql As String = String.Empty
-        Dim Rst As New ADODB.Recordset
 
         Try
             If Table_Name.Contains("_dlo") Or Table_Name.Contains("_del") Then
@@ -531,7 +527,6 @@ Public Class Frm_Create_Alter_Prj
     ''' </summary>
     Private Sub Create_Trigger(Table_Name As String)
         Dim Sql As String = String.Empty
-        Dim Rst As New ADODB.Recordset
 
         Try
 

@@ -84,28 +84,24 @@ Public Class Frm_Create_Tables_Audit
             Me.istr_Schema_Name_Audit = Strings.Left(Me.Cbx_Schema_Names.Items(Me.Cbx_Schema_Names.SelectedIndex).ToString(), InStr(Me.Cbx_Schema_Names.Items(Me.Cbx_Schema_Names.SelectedIndex).ToString(), "_", CompareMethod.Text)) & "audit"
         End If
 
-        Dim Lcl_Clb_Tables_Name As CheckedListBox = Me.Clb_Tables_Name
-
         Me.Set_Msg_Warning("Clear Triggers and  Tables Audit.")
 
         ' Iniciando barra progresso
-        Progress_Bars(Me.Sts_Status_Bars_Tssp_Progress_Bars, Me.Sts_Status_Bars_Tssl_Percentage, Me.Sts_Status_Bars_Tssl_Information, 0, Lcl_Clb_Tables_Name.Items.Count)
+        Progress_Bars(Me.Sts_Status_Bars_Tssp_Progress_Bars, Me.Sts_Status_Bars_Tssl_Percentage, Me.Sts_Status_Bars_Tssl_Information, 0, Me.Clb_Tables_Name.Items.Count)
 
-        For I As Integer = 0 To Lcl_Clb_Tables_Name.Items.Count - 1
+        For I As Integer = 0 To Me.Clb_Tables_Name.Items.Count - 1
 
             Progress_Bars(Me.Sts_Status_Bars_Tssp_Progress_Bars, Me.Sts_Status_Bars_Tssl_Percentage, Me.Sts_Status_Bars_Tssl_Information, 1, 0)
 
-            Me.Set_Msg_Warning("Table Name: " & Lcl_Clb_Tables_Name.Items(I).ToString())
+            Me.Set_Msg_Warning("Table Name: " & Me.Clb_Tables_Name.Items(I).ToString())
 
             ' Same order as in Process_Selection_Create: triggers first, then the table they write
             ' into.
-            Call Me.Drop_Triggers(Lcl_Clb_Tables_Name.Items(I).ToString())
-            Call Me.Drop_Table_Audit(Lcl_Clb_Tables_Name.Items(I).ToString())
+            Call Me.Drop_Triggers(Me.Clb_Tables_Name.Items(I).ToString())
+            Call Me.Drop_Table_Audit(Me.Clb_Tables_Name.Items(I).ToString())
         Next
 
         Me.Set_Msg_Warning("===========================================")
-
-        Lcl_Clb_Tables_Name = Nothing
     End Sub
 
     Private Sub Tsp_Tools_Bars_Tsb_Clear_Warnings_Click(sender As Object, e As EventArgs) Handles Tsp_Tools_Bars_Tsb_Clear_Warnings.Click
@@ -124,21 +120,19 @@ Public Class Frm_Create_Tables_Audit
             Me.istr_Schema_Name_Audit = Strings.Left(Me.Cbx_Schema_Names.Items(Me.Cbx_Schema_Names.SelectedIndex).ToString(), InStr(Me.Cbx_Schema_Names.Items(Me.Cbx_Schema_Names.SelectedIndex).ToString(), "_", CompareMethod.Text)) & "audit"
         End If
 
-        Dim Lcl_Clb_Tables_Name As CheckedListBox = Me.Clb_Tables_Name
-
         Me.Set_Msg_Warning("Initialize Equals Table Audit")
 
         ' Iniciando barra progresso
-        Progress_Bars(Me.Sts_Status_Bars_Tssp_Progress_Bars, Me.Sts_Status_Bars_Tssl_Percentage, Me.Sts_Status_Bars_Tssl_Information, 0, Lcl_Clb_Tables_Name.CheckedItems.Count)
+        Progress_Bars(Me.Sts_Status_Bars_Tssp_Progress_Bars, Me.Sts_Status_Bars_Tssl_Percentage, Me.Sts_Status_Bars_Tssl_Information, 0, Me.Clb_Tables_Name.CheckedItems.Count)
 
-        For I As Integer = 0 To Lcl_Clb_Tables_Name.CheckedItems.Count - 1
+        For I As Integer = 0 To Me.Clb_Tables_Name.CheckedItems.Count - 1
 
             Progress_Bars(Me.Sts_Status_Bars_Tssp_Progress_Bars, Me.Sts_Status_Bars_Tssl_Percentage, Me.Sts_Status_Bars_Tssl_Information, 1, 0)
 
-            Me.Set_Msg_Warning("Table Name: " & Lcl_Clb_Tables_Name.CheckedItems(I).ToString())
+            Me.Set_Msg_Warning("Table Name: " & Me.Clb_Tables_Name.CheckedItems(I).ToString())
 
             ' Alter Table Audit
-            Call Me.Alter_Table_Auditoria(Lcl_Clb_Tables_Name.CheckedItems(I).ToString())
+            Call Me.Alter_Table_Auditoria(Me.Clb_Tables_Name.CheckedItems(I).ToString())
 
             Me.Set_Msg_Warning("===========================================")
         Next
@@ -146,8 +140,6 @@ Public Class Frm_Create_Tables_Audit
         Me.Set_Msg_Warning("Tables audit adjust success.")
 
         Me.Set_Msg_Warning("Finish audit.")
-
-        Lcl_Clb_Tables_Name = Nothing
     End Sub
 
     Private Sub Tsp_Tools_Bars_Tsb_Recreate_Trigger_Click(sender As Object, e As EventArgs) Handles Tsp_Tools_Bars_Tsb_Recreate_Trigger.Click
@@ -988,42 +980,38 @@ Public Class Frm_Create_Tables_Audit
     ''' row of the checked tables. Progress restarts for the second pass.
     ''' </summary>
     Private Sub Process_Selection_Create()
-        Dim Lcl_Clb_Tables_Name As CheckedListBox = Me.Clb_Tables_Name
-
         Me.Set_Msg_Warning("Clear Trigegrs and Table Audit.")
 
         ' Iniciando barra progresso
-        Progress_Bars(Me.Sts_Status_Bars_Tssp_Progress_Bars, Me.Sts_Status_Bars_Tssl_Percentage, Me.Sts_Status_Bars_Tssl_Information, 0, Lcl_Clb_Tables_Name.CheckedItems.Count)
+        Progress_Bars(Me.Sts_Status_Bars_Tssp_Progress_Bars, Me.Sts_Status_Bars_Tssl_Percentage, Me.Sts_Status_Bars_Tssl_Information, 0, Me.Clb_Tables_Name.CheckedItems.Count)
 
         Dim Lcl_Counter As Integer
 
-        For Lcl_Counter = 0 To Lcl_Clb_Tables_Name.CheckedItems.Count - 1
+        For Lcl_Counter = 0 To Me.Clb_Tables_Name.CheckedItems.Count - 1
 
             Progress_Bars(Me.Sts_Status_Bars_Tssp_Progress_Bars, Me.Sts_Status_Bars_Tssl_Percentage, Me.Sts_Status_Bars_Tssl_Information, 1, 0)
 
-            Me.Set_Msg_Warning("Table Name: " & Lcl_Clb_Tables_Name.CheckedItems(Lcl_Counter).ToString())
+            Me.Set_Msg_Warning("Table Name: " & Me.Clb_Tables_Name.CheckedItems(Lcl_Counter).ToString())
 
             ' Triggers are dropped before their audit table. A trigger left pointing at a dropped
             ' table would make every insert, update or delete on the source table fail.
-            Call Me.Drop_Triggers(Lcl_Clb_Tables_Name.CheckedItems(Lcl_Counter).ToString())
-            Call Me.Drop_Table_Audit(Lcl_Clb_Tables_Name.CheckedItems(Lcl_Counter).ToString())
+            Call Me.Drop_Triggers(Me.Clb_Tables_Name.CheckedItems(Lcl_Counter).ToString())
+            Call Me.Drop_Table_Audit(Me.Clb_Tables_Name.CheckedItems(Lcl_Counter).ToString())
         Next
 
         Me.Set_Msg_Warning("===========================================")
 
-        Progress_Bars(Me.Sts_Status_Bars_Tssp_Progress_Bars, Me.Sts_Status_Bars_Tssl_Percentage, Me.Sts_Status_Bars_Tssl_Information, 0, Lcl_Clb_Tables_Name.CheckedItems.Count)
+        Progress_Bars(Me.Sts_Status_Bars_Tssp_Progress_Bars, Me.Sts_Status_Bars_Tssl_Percentage, Me.Sts_Status_Bars_Tssl_Information, 0, Me.Clb_Tables_Name.CheckedItems.Count)
 
-        For I As Integer = 0 To Lcl_Clb_Tables_Name.CheckedItems.Count - 1 Step 1
+        For I As Integer = 0 To Me.Clb_Tables_Name.CheckedItems.Count - 1 Step 1
 
             Progress_Bars(Me.Sts_Status_Bars_Tssp_Progress_Bars, Me.Sts_Status_Bars_Tssl_Percentage, Me.Sts_Status_Bars_Tssl_Information, 1, 0)
 
             ' Processa os comando para a criação da auditoria de cada tabela.
-            Call Me.Process_Create(Lcl_Clb_Tables_Name.CheckedItems(I).ToString())
+            Call Me.Process_Create(Me.Clb_Tables_Name.CheckedItems(I).ToString())
 
             Me.Set_Msg_Warning("===========================================")
         Next
-
-        Lcl_Clb_Tables_Name = Nothing
     End Sub
 
     ''' <summary>
@@ -1139,27 +1127,23 @@ Public Class Frm_Create_Tables_Audit
     ''' columns. Between the drop and the create for a table, changes to that table are not audited.
     ''' </summary>
     Private Sub Process_Selection_Create_Only_Triggers()
-        Dim Lcl_Clb_Tables_Name As CheckedListBox = Me.Clb_Tables_Name
-
         Me.Set_Msg_Warning("Recreate Trigegrs")
 
         ' Iniciando barra progresso
-        Progress_Bars(Me.Sts_Status_Bars_Tssp_Progress_Bars, Me.Sts_Status_Bars_Tssl_Percentage, Me.Sts_Status_Bars_Tssl_Information, 0, Lcl_Clb_Tables_Name.CheckedItems.Count)
+        Progress_Bars(Me.Sts_Status_Bars_Tssp_Progress_Bars, Me.Sts_Status_Bars_Tssl_Percentage, Me.Sts_Status_Bars_Tssl_Information, 0, Me.Clb_Tables_Name.CheckedItems.Count)
 
-        For I As Integer = 0 To Lcl_Clb_Tables_Name.CheckedItems.Count - 1
+        For I As Integer = 0 To Me.Clb_Tables_Name.CheckedItems.Count - 1
 
             Progress_Bars(Me.Sts_Status_Bars_Tssp_Progress_Bars, Me.Sts_Status_Bars_Tssl_Percentage, Me.Sts_Status_Bars_Tssl_Information, 1, 0)
 
-            Me.Set_Msg_Warning("Table Name: " & Lcl_Clb_Tables_Name.CheckedItems(I).ToString())
+            Me.Set_Msg_Warning("Table Name: " & Me.Clb_Tables_Name.CheckedItems(I).ToString())
 
             Me.Set_Msg_Warning("Drop Trigger.")
-            Call Me.Drop_Triggers(Lcl_Clb_Tables_Name.CheckedItems(I).ToString())
+            Call Me.Drop_Triggers(Me.Clb_Tables_Name.CheckedItems(I).ToString())
 
             Me.Set_Msg_Warning("Create Triggers.")
-            Call Me.Create_Triggers(Lcl_Clb_Tables_Name.CheckedItems(I).ToString())
+            Call Me.Create_Triggers(Me.Clb_Tables_Name.CheckedItems(I).ToString())
         Next
-
-        Lcl_Clb_Tables_Name = Nothing
     End Sub
 
     ''' <summary>

@@ -135,7 +135,7 @@ Public Class Frm_Cadastro_Cnf_DDA
         Dim lstr_Table_Comment_Falcon As String = ""
         Dim lstr_Table_Name_dda As String = ""
         Dim lstr_Table_Comment_dda As String = ""
-        Dim lstr_Command_Insert As String = ""
+        Dim lstr_Command As String = ""
 
         Try
 
@@ -179,13 +179,13 @@ Public Class Frm_Cadastro_Cnf_DDA
 
                     ' The column list and the VALUES list must keep the same order. The user
                     ' column added here has to stay paired with the user value appended below.
-                    lstr_Command_Insert = "INSERT INTO " & Clas_Main.Integracao.BD_Falcon & "." & Istr_Table_Name & "(`table_name`, `table_comment`, `table_name_dda`, `table_comment_dda`, `vigencia`, `ativo`, `dt_cadastro`" & Mod_Head.Get_User_Column_Name() & ") " _
+                    lstr_Command = "INSERT INTO " & Clas_Main.Integracao.BD_Falcon & "." & Istr_Table_Name & "(`table_name`, `table_comment`, `table_name_dda`, `table_comment_dda`, `vigencia`, `ativo`, `dt_cadastro`" & Mod_Head.Get_User_Column_Name() & ") " _
                                    & "VALUES ('" & Clas_Main.Set_String_MySql(lstr_Table_Name_Falcon, False) & "', '" & Clas_Main.Set_String_MySql(lstr_Table_Comment_Falcon, False) & "', '" & Clas_Main.Set_String_MySql(lstr_Table_Name_dda, False) & "', '" & Clas_Main.Set_String_MySql(lstr_Table_Comment_dda, False) _
                                    & "','" & Clas_Main.Set_Date_MySql(Dtp_Vigencia.Value, False) & "', 1, CURRENT_TIMESTAMP()"
-                    lstr_Command_Insert &= Mod_Head.Set_User_Table_Name(Mod_Head.User_Table_Insert, "")
-                    lstr_Command_Insert = lstr_Command_Insert & ")"
+                    lstr_Command &= Mod_Head.Set_User_Table_Name(Mod_Head.User_Table_Insert, "")
+                    lstr_Command = lstr_Command & ")"
 
-                    Clas_MySQL.Adodb_Connection.Execute(lstr_Command_Insert)
+                    Clas_MySQL.Adodb_Connection.Execute(lstr_Command)
 
                 Else
                     MessageBox.Show("Você precisa selecionar uma tabela do Falcon e da DDA para poder salvar!", Clas_Main.Default_MessageBox_System, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -200,10 +200,10 @@ Public Class Frm_Cadastro_Cnf_DDA
                             ' "Código" is the alias for `id` in Carrega_Configuracoes_Tabelas.
                             ldbl_Codigo = CDbl(.SelectedRows(0).Cells("Código").Value.ToString)
 
-                            lstr_Command_Insert = "UPDATE " & Clas_Main.Integracao.BD_Falcon & "." & Istr_Table_Name & " " _
+                            lstr_Command = "UPDATE " & Clas_Main.Integracao.BD_Falcon & "." & Istr_Table_Name & " " _
                                 & "SET `ativo` = 1" & Mod_Head.Set_User_Table_Name(Mod_Head.User_Table_Update, "") & " WHERE `id` = " & ldbl_Codigo
 
-                            Clas_MySQL.Adodb_Connection.Execute(lstr_Command_Insert)
+                            Clas_MySQL.Adodb_Connection.Execute(lstr_Command)
                         Else
                             MessageBox.Show("Você precisa selecionar um registro para poder ativar!", Clas_Main.Default_MessageBox_System, MessageBoxButtons.OK, MessageBoxIcon.Information)
                         End If
@@ -219,10 +219,10 @@ Public Class Frm_Cadastro_Cnf_DDA
                         If .SelectedRows.Count = 1 Then
                             ldbl_Codigo = CDbl(.SelectedRows(0).Cells("Código").Value.ToString)
 
-                            lstr_Command_Insert = "UPDATE " & Clas_Main.Integracao.BD_Falcon & "." & Istr_Table_Name & " " _
+                            lstr_Command = "UPDATE " & Clas_Main.Integracao.BD_Falcon & "." & Istr_Table_Name & " " _
                                 & "SET `ativo` = 0" & Mod_Head.Set_User_Table_Name(Mod_Head.User_Table_Update, "") & " WHERE `id` = " & ldbl_Codigo
 
-                            Clas_MySQL.Adodb_Connection.Execute(lstr_Command_Insert)
+                            Clas_MySQL.Adodb_Connection.Execute(lstr_Command)
                         Else
                             MessageBox.Show("Você precisa selecionar um registro para poder desativar!", Clas_Main.Default_MessageBox_System, MessageBoxButtons.OK, MessageBoxIcon.Information)
                         End If
